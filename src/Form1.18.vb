@@ -14,11 +14,11 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
 #Region "Form1 Inits"
-    Private gen_signal_fixed As Boolean = False
-    Private new_work_space As Boolean = True
+    Public gen_signal_fixed As Boolean = False
+    Public new_work_space As Boolean = True
     Public setting_c_ch(8, 5) As Color
 
-    Private fft_need_rebuild(8) As Boolean
+    Public fft_need_rebuild(8) As Boolean
 
 
     Public max_fft_amplitude(16) As Double
@@ -621,9 +621,7 @@ Partial Public Class Form1
 #End Region
 
     Public Sub New()
-        ' This must run before InitializeComponent, because the form's resources load in the UI
-        ' culture that is current at that point. The form therefore always starts in French.
-        Thread.CurrentThread.CurrentUICulture = New CultureInfo("fr")
+        ' The form's resources load in the UI culture that is current here, the default one.
         InitializeComponent()
     End Sub
 

@@ -65,6 +65,31 @@ Partial Public Class Form1
         Return glmatrix(12)
     End Function
 
+    ''' <summary>
+    ''' Runs every configured decoder again on the samples now in plot, each from its stored
+    ''' settings and in its own slot. The baud-rate warnings are held back meanwhile, so the re-run
+    ''' does not wait on a message box.
+    ''' </summary>
+    Public Sub refresh_decoders()
+        Dim n As Integer
+        Dim uart_warning As Boolean = form_dec.baud_rate_incorrect_warning.Checked
+        Dim can_warning As Boolean = form_dec.can_baud_rate_incorrect_warning.Checked
+        form_dec.baud_rate_incorrect_warning.Checked = False
+        form_dec.can_baud_rate_incorrect_warning.Checked = False
+        For n = 0 To 7
+            If active_decoders(n).id <> "" Then
+                dec_to_edit = n
+                CallByName(form_dec, "decode_" & active_decoders(n).id, CallType.Method, True, active_decoders(n).n, True)
+            End If
+        Next
+        dec_to_edit = -1
+        form_dec.baud_rate_incorrect_warning.Checked = uart_warning
+        form_dec.can_baud_rate_incorrect_warning.Checked = can_warning
+        reorganise_active_enc_list()
+        drawing_changed = True
+        redraw_frontbuffer = True
+    End Sub
+
     Public Sub reorganise_active_enc_list()
         Dim i As Integer
         Dim str As String
@@ -319,13 +344,12 @@ Partial Public Class Form1
         ElseIf e.KeyChar = " "c Then
         End If
 
-        If form_main.PictureBox1.Focused = True Then
+        If mouse_over = True Then
             'numeric keys always refer to Markers, not other displays (time, annotations, etc..)
             For num = 0 To 9
                 If CStr(e.KeyChar) = num.ToString Then
-                    ' Upper bound is inclusive of marker_count. Keys 0..9 jump to the marker named
-                    ' M plus that digit.
-                    For marker_enum = 0 To marker_count
+                    ' Keys 0..9 jump to the marker named M plus that digit.
+                    For marker_enum = 0 To marker_count - 1
                         If markers_names(marker_enum) = "M" & num.ToString Then
                             oldstart = start_sample()
                             ' Starts the view one screen before the marker, so the marker lands at

@@ -3,14 +3,9 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public Const default_user_com As String = _
-    "~ User comments ~" & vbCrLf & _
-    "~~~~~~~~~~~~~~~~~" & vbCrLf & _
-    "User can type here any comments relative to the waveform." & vbCrLf & _
-    "Those comments are preserved and saved in the .SST (ScanaStudio Workspace) file along with the waveform, decoders, and all other configurations."
 
     Public line_space As Object
-    Public sample_period_ms As Object
+    Public sample_period_ms As Object = 0.001 ' 1 MHz until the sampling rate combo sets it
 
     ''' <summary>
     ''' Returns the folder of the running assembly with a trailing backslash, e.g. "C:\app\x.exe"
@@ -147,16 +142,16 @@ Partial Public Class Form1
             form_sl2_gen_timing_options.gen_samp_depth.Items.Add(sampling_depth)
         Next
 
-        evvivan_docking.dock_form(Form_sl2_gen)
-        evvivan_docking.dock_form(form_dec_main)
-        evvivan_docking.dock_form(form_scanalogic2)
+        ika_docking.dock_form(Form_sl2_gen)
+        ika_docking.dock_form(form_dec_main)
+        ika_docking.dock_form(form_scanalogic2)
 
         load_form_in_bg(form_wait)
         load_form_in_bg(form_update)
 
-        evvivan_docking.close_docked_form(Form_sl2_gen)
-        evvivan_docking.close_docked_form(form_dec_main)
-        evvivan_docking.close_docked_form(form_scanalogic2)
+        ika_docking.close_docked_form(Form_sl2_gen)
+        ika_docking.close_docked_form(form_dec_main)
+        ika_docking.close_docked_form(form_scanalogic2)
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -174,13 +169,13 @@ Partial Public Class Form1
         temp_img = start_top_button.Image
 
         build_int2bin_lut()
-        evvivan_docking.initialise_main_dock()
+        ika_docking.initialise_main_dock()
         Me.load_child_forms()
         main_dock.visible = True
 
         ' The dock is initialised before and after the child forms load; keep both calls in this
         ' order.
-        evvivan_docking.initialise_main_dock()
+        ika_docking.initialise_main_dock()
         local_version = updates.current_version.build
         ' Must run before the loop below, which reaches the channel menu items through ch_hidden.
         ' Only ch_hidden(0) to (3) are assigned there, so n_channels above 4 leaves later entries

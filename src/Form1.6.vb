@@ -20,9 +20,6 @@ Imports ScanaStudio.general_functions
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public Const C_1u As Double = 0.0000001 ' For base 10 log
-
-    Public Const GL_MIN_SCALE As Single = 0.000001F
     Public Const TIME_TABLE_Y_OFFSET As Integer = 45
 
     Public Sub fft_set_all_channels_need_rebuild()

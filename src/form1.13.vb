@@ -118,6 +118,88 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' Follows the mouse over the view: the cursor readout, the channel and legend under it, the
+    ''' marker or time measure it points at and the context menu that goes with it. While the
+    ''' button is down it pans the view, or skews the compared waveform; a marker or measure being
+    ''' moved follows it, a measure also following the channel under it.
+    ''' </summary>
+    Public Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Dim i As Integer
+        Dim y_up As Integer = form_main.PictureBox1.Height - e.Y ' line_base counts up from the bottom
+        Dim last_x As Integer = mouse_x
+        Dim distance As Integer
+        Dim best_distance As Integer = Integer.MaxValue
+        Dim sample As Integer
+        Dim tolerance As Integer
+
+        mouse_x = e.X
+        mouse_y = e.Y
+        mouse_over = True
+
+        For i = 0 To n_channels - 1
+            If ch_hidden(i).Checked = False Then
+                distance = Abs(y_up - (line_base(i) + channel_height / 2))
+                If distance < best_distance Then
+                    best_distance = distance
+                    mouse_cur_channel = i
+                End If
+            End If
+        Next
+        mouse_in_legend_region = (e.X >= 5 And e.X <= 85 And y_up >= line_base(mouse_cur_channel) - anim_max_steps And y_up <= line_base(mouse_cur_channel) + channel_height + anim_max_steps)
+        If mouse_in_legend_region Then last_highligted_legend = mouse_cur_channel
+        redraw_frontbuffer = True
+        If sampling_done = False Then Exit Sub
+
+        sample = start_sample() + glc_pixels_to_samples(e.X)
+        If moving_marker < 999 Then
+            markers(moving_marker) = sample
+            If quick_time_step = 2 Then dt_level(dt_count - 1) = mouse_cur_channel
+            drawing_changed = True
+        ElseIf moving_dt < 999 Then
+            markers(dt1(moving_dt)) += sample - (start_sample() + glc_pixels_to_samples(last_x))
+            markers(dt2(moving_dt)) += sample - (start_sample() + glc_pixels_to_samples(last_x))
+            dt_level(moving_dt) = mouse_cur_channel
+            drawing_changed = True
+        ElseIf mouse_d And ts_skew_compare.Checked Then
+            compare_skew = compare_skew_start + e.X - mouse_d_x
+            comp_offset = glc_pixel_to_gloffset(compare_skew)
+        ElseIf mouse_d And Not mouse_in_legend_region Then
+            gl_translate(glc_pixel_to_gloffset(e.X - last_x))
+        End If
+
+        ' What is under the cursor: a marker first, then a time measure.
+        curr_hl_marker = 999
+        hl_delta_t = 999
+        tolerance = glc_pixels_to_samples(5)
+        best_distance = Integer.MaxValue
+        For i = 0 To marker_count - 1
+            distance = Abs(markers(i) - sample)
+            If distance <= tolerance And distance < best_distance And i <> moving_marker Then
+                best_distance = distance
+                curr_hl_marker = i
+            End If
+        Next
+        marker_hl = (curr_hl_marker < 999)
+        If Not marker_hl Then
+            For i = 0 To dt_count - 1
+                If dt_level(i) = mouse_cur_channel And sample >= Min(markers(dt1(i)), markers(dt2(i))) And sample <= Max(markers(dt1(i)), markers(dt2(i))) Then
+                    hl_delta_t = i
+                End If
+            Next
+        End If
+
+        If ts_fft.Checked Then
+            form_main.PictureBox1.ContextMenuStrip = fft_menu
+        ElseIf marker_hl Then
+            form_main.PictureBox1.ContextMenuStrip = marker_menu
+        ElseIf hl_delta_t < 999 Then
+            form_main.PictureBox1.ContextMenuStrip = time_measure_menu
+        Else
+            form_main.PictureBox1.ContextMenuStrip = waveform_menu
+        End If
+    End Sub
+
     Sub update_last_mid_position()
 
         ' For example, start 1000 with 500 samples per screen gives a middle sample of 1250.
@@ -253,6 +335,7 @@ Partial Public Class Form1
             dt2(i) = dt2(i + 1)
             dt_visible(i) = dt_visible(i + 1)
             dt_level(i) = dt_level(i + 1)
+            markers_lables(i) = markers_lables(i + 1)
         Next
         dt_count = dt_count - 1
 

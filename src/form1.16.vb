@@ -186,7 +186,7 @@ trigger_pos_found:
             Select Case load_playback_state_machine
                 Case 0
                     usb_data(0) = 12
-                    Dig_IO_bytes = hid_write(usb_data)
+                    Dig_IO_bytes = avr_hid.hid_write(usb_data)
 
                     Dim watch As New System.Diagnostics.Stopwatch()
 
@@ -223,7 +223,7 @@ trigger_pos_found:
 
                     usb_data(0) = 8
                     usb_data(1) = load_playback_curr_channel
-                    Dig_IO_bytes = hid_write(usb_data)
+                    Dig_IO_bytes = avr_hid.hid_write(usb_data)
                     usb_data(0) = 7
 
                     ' Each command 7 packet carries 124 bytes at usb_data(4) to (127), at one bit
@@ -238,7 +238,7 @@ trigger_pos_found:
                             End If
                             usb_data(4 + i) = brute_samples(load_playback_curr_channel, i + sent_bytes)
                         Next
-                        Dig_IO_bytes = hid_write(usb_data)
+                        Dig_IO_bytes = avr_hid.hid_write(usb_data)
 
                         sent_bytes = sent_bytes + 124
                         load_playback_programme_counter = load_playback_programme_counter + 124
@@ -248,7 +248,7 @@ trigger_pos_found:
 
                     End While
                     usb_data(0) = 11
-                    Dig_IO_bytes = hid_write(usb_data)
+                    Dig_IO_bytes = avr_hid.hid_write(usb_data)
 
                     ' Each pass through state 1 sends two consecutive channels.
                     load_playback_curr_channel = load_playback_curr_channel + 1
@@ -256,7 +256,7 @@ trigger_pos_found:
 
                     usb_data(0) = 8
                     usb_data(1) = load_playback_curr_channel
-                    Dig_IO_bytes = hid_write(usb_data)
+                    Dig_IO_bytes = avr_hid.hid_write(usb_data)
                     usb_data(0) = 7
 
                     While (sent_bytes < (current_sampling_depth / 8))
@@ -266,7 +266,7 @@ trigger_pos_found:
                             End If
                             usb_data(4 + i) = brute_samples(load_playback_curr_channel, i + sent_bytes)
                         Next
-                        Dig_IO_bytes = hid_write(usb_data)
+                        Dig_IO_bytes = avr_hid.hid_write(usb_data)
 
                         sent_bytes = sent_bytes + 124
                         load_playback_programme_counter = load_playback_programme_counter + 124
@@ -274,7 +274,7 @@ trigger_pos_found:
 
                     End While
                     usb_data(0) = 11
-                    Dig_IO_bytes = hid_write(usb_data)
+                    Dig_IO_bytes = avr_hid.hid_write(usb_data)
                     ' In mode 1 a second pass sends channels 2 and 3, so all four go out. State 1
                     ' then selects the channel again with command 8.
                     If current_scanalogic_mode = 1 Then
@@ -286,7 +286,7 @@ trigger_pos_found:
 
                             usb_data(0) = 8
                             usb_data(1) = load_playback_curr_channel
-                            Dig_IO_bytes = hid_write(usb_data)
+                            Dig_IO_bytes = avr_hid.hid_write(usb_data)
                         Else
                             load_playback_state_machine = 4
                         End If
@@ -392,7 +392,7 @@ no_error:
         ' Command 2 is sent only while neither worker is busy and the generator is off. usb_data
         ' is the same buffer the workers fill.
         usb_data(0) = 2
-        hid_write(usb_data)
+        avr_hid.hid_write(usb_data)
 
     End Sub
     Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)

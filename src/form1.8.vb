@@ -118,7 +118,7 @@ Partial Public Class Form1
             ' part is zero only when current is a multiple of 10 * t_step, so every tenth grid
             ' line becomes a major, labelled line. With t_step 2, current 20 gives 20000 mod 20000
             ' = 0 (major), and 22 gives 2000 (minor).
-            Math.DivRem(current * 1000, 10000 * grid_zoom_levels(zoom_level_id).t_step, part)
+            Math.DivRem(CLng(current * 1000), CLng(10000 * grid_zoom_levels(zoom_level_id).t_step), part)
             If part = 0 Then
                 ' Lines and arrows are drawn only at positive pixel positions, but the label after
                 ' this block is drawn either way.
@@ -163,7 +163,7 @@ Partial Public Class Form1
                     cur_delta_t = current
                     While (part <> 0)
                         cur_delta_t = cur_delta_t - grid_zoom_levels(zoom_level_id).t_step
-                        Math.DivRem(cur_delta_t * 1000, 10000 * grid_zoom_levels(zoom_level_id).t_step, part)
+                        Math.DivRem(CLng(cur_delta_t * 1000), CLng(10000 * grid_zoom_levels(zoom_level_id).t_step), part)
                     End While
                     ' The frequency base is scaled from the time base by freq_step / t_step.
                     cur_delta_freq = cur_delta_t * freq_step / grid_zoom_levels(zoom_level_id).t_step

@@ -50,9 +50,9 @@ Module ika_docking
         Form1.tsbutton_show_decoder_main.Checked = False
         Form1.ts_config.Checked = False
         Form1.ts_show_gen.Checked = False
-        If target_form Is m_form_dec_main Then
+        If target_form Is form_dec_main Then
             Form1.tsbutton_show_decoder_main.Checked = True
-        ElseIf target_form Is m_form_scanalogic2 Then
+        ElseIf target_form Is form_scanalogic2 Then
             Form1.ts_config.Checked = True
         Else
             ' Any form other than these two is tied to the generator button.
@@ -63,9 +63,9 @@ Module ika_docking
             ' Docking the form that is already docked acts as a toggle and closes it.
             If current_docked_form Is target_form Then
                 'The form is already docked: close it
-                If target_form Is m_form_dec_main Then
+                If target_form Is form_dec_main Then
                     Form1.tsbutton_show_decoder_main.Checked = False
-                ElseIf target_form Is m_form_scanalogic2 Then
+                ElseIf target_form Is form_scanalogic2 Then
                     Form1.ts_config.Checked = False
                 Else
                     Form1.ts_show_gen.Checked = False
