@@ -1,0 +1,114 @@
+' Runs the program's forms on one thread of their own, as the program runs them: the default
+' instances (Form1, form_main, ...) belong to the thread that made them, and so does the GL
+' context. Message boxes the program shows are answered and kept in `messages`.
+Public Module ui
+    Private ReadOnly work As New Concurrent.BlockingCollection(Of Action)
+    Private ui_thread As Threading.Thread
+    Public messages As New List(Of String)
+    Public answer As DialogResult = DialogResult.OK
+
+    Public Sub run(ByVal action As Action)
+        If ui_thread Is Nothing Then
+            ui_thread = New Threading.Thread(Sub()
+                                                 For Each a As Action In work.GetConsumingEnumerable()
+                                                     a()
+                                                 Next
+                                             End Sub)
+            ui_thread.IsBackground = True
+            ui_thread.SetApartmentState(Threading.ApartmentState.STA)
+            ui_thread.Start()
+        End If
+        Dim failure As Exception = Nothing
+        Using done As New Threading.ManualResetEventSlim
+            work.Add(Sub()
+                         Try
+                             main()
+                             action()
+                         Catch ex As Exception
+                             failure = ex
+                         End Try
+                         done.Set()
+                     End Sub)
+            done.Wait()
+        End Using
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    ' The main window, loaded and shown once, as the program starts it.
+    Public Function main() As ScanaStudio.Form1
+        Dim form As ScanaStudio.Form1 = ScanaStudio.My.MyProject.Forms.Form1
+        If Not form.Visible Then
+            Dim answerer As New Timer With {.Interval = 50}
+            AddHandler answerer.Tick, AddressOf answer_message_boxes
+            answerer.Start()
+            form.Show()
+            pump(500)
+        End If
+        Return form
+    End Function
+
+    Private Sub answer_message_boxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms
+            If f.GetType().Name.Contains("MessageBox") Then
+                Dim text As String = ""
+                For Each c As Control In f.Controls
+                    text &= c.Text
+                Next
+                messages.Add(f.Text & ": " & text)
+                f.DialogResult = answer
+                f.Close()
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ' Lets the window's timers and the workers' completion handlers run, for ms milliseconds or
+    ' until done says so.
+    Public Sub pump(ByVal ms As Integer, Optional ByVal done As Func(Of Boolean) = Nothing)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While watch.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            If done IsNot Nothing AndAlso done() Then Exit While
+            Threading.Thread.Sleep(5)
+        End While
+    End Sub
+
+    Public Function temp_file(ByVal name As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "scanastudio-tests")
+        Directory.CreateDirectory(folder)
+        Return Path.Combine(folder, name)
+    End Function
+
+    ' A legacy capture (.scl, compressed form): period, depth, then each channel's samples packed
+    ' eight to a byte, the earliest in bit 7.
+    Public Function write_scl(ByVal name As String, ByVal period_ms As Double, ByVal levels As Func(Of Integer, Integer, Integer), Optional ByVal depth As Integer = 9920) As String
+        Dim file As String = temp_file(name)
+        Using w As New StreamWriter(file)
+            w.WriteLine("scanalogic_commpressedV2")
+            w.WriteLine(period_ms.ToString(Globalization.CultureInfo.InvariantCulture))
+            w.WriteLine(depth)
+            For ch As Integer = 0 To 3
+                For b As Integer = 0 To depth \ 8
+                    Dim value As Integer = 0
+                    For bit As Integer = 0 To 7
+                        value = value * 2 + levels(ch, b * 8 + bit)
+                    Next
+                    w.WriteLine(value)
+                Next
+            Next
+            w.WriteLine(0)
+            w.WriteLine(0)
+            For ch As Integer = 1 To 4
+                w.WriteLine("CH" & ch)
+            Next
+        End Using
+        Return file
+    End Function
+
+    ' Opens a file as a drop on the view does.
+    Public Sub open(ByVal file As String)
+        ScanaStudio.My.MyProject.Forms.Form1.drag_path = file
+        ScanaStudio.My.MyProject.Forms.Form1.LoadDataStreamToolStripMenuItem_Click(Nothing, EventArgs.Empty)
+        pump(200)
+    End Sub
+End Module
