@@ -50,11 +50,7 @@ Public Module ui
     Private Sub answer_message_boxes(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms
             If f.GetType().Name.Contains("MessageBox") Then
-                Dim text As String = ""
-                For Each c As Control In f.Controls
-                    text &= c.Text
-                Next
-                messages.Add(f.Text & ": " & text)
+                messages.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = answer
                 f.Close()
                 Exit For
@@ -72,6 +68,23 @@ Public Module ui
             Threading.Thread.Sleep(5)
         End While
     End Sub
+
+    ' Mouse events into form_main's own handlers, as the view raises them.
+    Public Sub mouse(ByVal handler As String, ByVal x As Integer, ByVal y As Integer, Optional ByVal button As MouseButtons = MouseButtons.None)
+        Dim view As ScanaStudio.form_main = ScanaStudio.My.MyProject.Forms.form_main
+        view.GetType().GetMethod("PictureBox1_" & handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {view.PictureBox1, New MouseEventArgs(button, 1, x, y, 0)})
+    End Sub
+
+    ' The view's x pixel of a sample, and the y pixel of the middle of a channel's band.
+    Public Function x_of(ByVal sample As Integer) As Integer
+        Dim form As ScanaStudio.Form1 = ScanaStudio.My.MyProject.Forms.Form1
+        Return CInt((sample - form.start_sample()) * 4 * form.glg_scale(True))
+    End Function
+
+    Public Function y_of(ByVal channel As Integer) As Integer
+        Dim form As ScanaStudio.Form1 = ScanaStudio.My.MyProject.Forms.Form1
+        Return ScanaStudio.My.MyProject.Forms.form_main.PictureBox1.Height - CInt(form.line_base(channel) + form.channel_height / 2)
+    End Function
 
     Public Function temp_file(ByVal name As String) As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "scanastudio-tests")

@@ -1,0 +1,141 @@
+' The waveform view following the mouse: readout, panning, markers, time measures, block edits.
+Public Class waveform_view_tests
+    Private Shared Function square() As ScanaStudio.Form1
+        ui.open(ui.write_scl("view.scl", 0.001, Function(ch, k) (k \ 100) Mod 2))
+        Dim form As ScanaStudio.Form1 = ui.main()
+        form.timer_handle()
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub hover_gives_the_cursor_time_channel_and_legend()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   ui.mouse("MouseMove", ui.x_of(150), ui.y_of(2))
+                   form.timer_handle()
+                   Assert.True(form.mouse_over)
+                   Assert.Equal(2, form.mouse_cur_channel)
+                   Assert.InRange(form.current_sample, 140, 160)
+                   Assert.StartsWith(" Cursor = ", form.tslabel3.Text)
+                   Assert.False(form.mouse_in_legend_region)
+                   ui.mouse("MouseMove", 40, ui.y_of(1))
+                   Assert.True(form.mouse_in_legend_region)
+                   Assert.Equal(1, form.last_highligted_legend)
+                   Assert.Same(form.waveform_menu, ScanaStudio.My.MyProject.Forms.form_main.PictureBox1.ContextMenuStrip)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub dragging_pans_the_view()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   form.gl_zoom(4, 0)
+                   Dim before As Integer = form.start_sample()
+                   Dim px As Single = 4 * form.glg_scale(True)
+                   ui.mouse("MouseDown", 600, 100, MouseButtons.Left)
+                   ui.mouse("MouseMove", 600 - CInt(40 * px), 100, MouseButtons.Left)
+                   ui.mouse("MouseUp", 600 - CInt(40 * px), 100, MouseButtons.Left)
+                   Assert.InRange(form.start_sample() - before, 39, 41)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub a_marker_is_added_moved_found_and_deleted()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   form.marker_count = 0
+                   ui.mouse("MouseMove", ui.x_of(100), ui.y_of(0))
+                   form.ToolStripMenuItem4.PerformClick()
+                   ui.mouse("MouseMove", ui.x_of(300), ui.y_of(0))
+                   Assert.Equal(1, form.marker_count)
+                   Assert.InRange(form.markers(0), 299, 301)
+                   ui.mouse("MouseClick", ui.x_of(300), ui.y_of(0), MouseButtons.Left)
+                   Assert.Equal(999, form.moving_marker)
+                   ui.mouse("MouseMove", ui.x_of(300) + 2, ui.y_of(0))
+                   Assert.Equal(0, form.curr_hl_marker)
+                   Assert.True(form.marker_hl)
+                   Assert.Same(form.marker_menu, ScanaStudio.My.MyProject.Forms.form_main.PictureBox1.ContextMenuStrip)
+                   form.DeleteMarkerToolStripMenuItem.PerformClick()
+                   Assert.Equal(0, form.marker_count)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub a_time_measure_targets_a_channel_and_edits_its_block()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   form.marker_count = 0
+                   form.dt_count = 0
+                   ui.mouse("MouseMove", ui.x_of(20), ui.y_of(1))
+                   form.ToolStripMenuItem5.PerformClick()
+                   ui.mouse("MouseClick", ui.x_of(20), ui.y_of(1), MouseButtons.Left)
+                   ui.mouse("MouseMove", ui.x_of(80), ui.y_of(3))
+                   ui.mouse("MouseClick", ui.x_of(80), ui.y_of(3), MouseButtons.Left)
+                   Assert.Equal(1, form.dt_count)
+                   Assert.Equal(3, form.dt_level(0))
+                   ui.mouse("MouseMove", ui.x_of(50), ui.y_of(3))
+                   Assert.Equal(0, form.hl_delta_t)
+                   Assert.Same(form.time_measure_menu, ScanaStudio.My.MyProject.Forms.form_main.PictureBox1.ContextMenuStrip)
+                   form.MakeBlockHIGHToolStripMenuItem.PerformClick()
+                   For k As Integer = form.markers(0) To form.markers(1) - 1
+                       Assert.Equal(1, ScanaStudio.general_functions.plot(3, k))
+                   Next
+                   ' A marker that a measure uses is not deleted.
+                   ui.messages.Clear()
+                   ui.mouse("MouseMove", ui.x_of(form.markers(1)), ui.y_of(3))
+                   form.DeleteMarkerToolStripMenuItem.PerformClick()
+                   Assert.Equal(2, form.marker_count)
+                   Assert.Contains(ui.messages, Function(m) m.Contains("Cannot delete marker"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub deleting_a_measure_keeps_the_later_comments_on_their_blocks()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   form.dt_count = 3
+                   form.markers_lables(0) = "first"
+                   form.markers_lables(1) = "second"
+                   form.markers_lables(2) = "third"
+                   form.del_dt_measure(0)
+                   Assert.Equal("second", form.markers_lables(0))
+                   Assert.Equal("third", form.markers_lables(1))
+                   form.dt_count = 0
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub number_keys_go_to_the_marker_of_that_name()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   form.gl_zoom(8, 0)
+                   form.marker_count = 2
+                   form.markers(0) = 9000 : form.markers_names(0) = "M1"
+                   form.markers(1) = 3000 : form.markers_names(1) = "M2"
+                   form.markers_names(2) = "M1"
+                   ui.mouse("MouseMove", 300, ui.y_of(0))
+                   form.GetType().GetMethod("Form1_KeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, New KeyPressEventArgs("1"c)})
+                   Assert.InRange(form.start_sample() + form.samples_per_screen(), 8980, 9020)
+                   form.marker_count = 0
+                   form.markers_names(2) = Nothing
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub dragging_with_skew_on_shifts_the_compared_waveform()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   form.ts_skew_compare.Enabled = True
+                   form.ts_skew_compare.Checked = True
+                   Dim start As Integer = form.start_sample()
+                   ui.mouse("MouseDown", 500, 100, MouseButtons.Left)
+                   ui.mouse("MouseMove", 530, 100, MouseButtons.Left)
+                   ui.mouse("MouseUp", 530, 100, MouseButtons.Left)
+                   form.ts_skew_compare.Checked = False
+                   Assert.Equal(30, form.compare_skew)
+                   Assert.Equal(30, form.compare_skew_start)
+                   Assert.Equal(start, form.start_sample())
+                   Assert.Equal(form.glc_pixel_to_gloffset(30), form.comp_offset, 5)
+               End Sub)
+    End Sub
+End Class
