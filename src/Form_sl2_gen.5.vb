@@ -27,6 +27,7 @@ Partial Public Class Form_sl2_gen
     Private Sub bg_generate_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bg_generate.RunWorkerCompleted
         sampling_done = True
         Form1.n_samples_v2 = Val(form_scanalogic2.sampling_depth.SelectedItem)
+        rebuild_brute_samples()
         Form1.refresh_decoders()
         redraw_frontbuffer = True
         ' Only a save request closes the generator window after generation ends. The flag is

@@ -114,7 +114,7 @@ trigger_pos_found:
 
                         'create a marker if it is possible
                         If marker_count < 1 Then
-                            add_marker(coarse_trigger_pos)
+                            add_marker(coarse_trigger_pos - start_sample()) ' add_marker counts from the view's first sample
                             ' The index is taken as the last marker slot after add_marker. The
                             ' else branch reuses that same index on later captures.
                             index_of_trigger_marker = marker_count - 1

@@ -17,6 +17,18 @@ Public Module ui
             ui_thread.IsBackground = True
             ui_thread.SetApartmentState(Threading.ApartmentState.STA)
             ui_thread.Start()
+            ' Mono's finalizers of forms left open at exit may crash the runner: close them first.
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                                Using closed As New Threading.ManualResetEventSlim
+                                                                    work.Add(Sub()
+                                                                                 For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                                                                                     f.Dispose()
+                                                                                 Next
+                                                                                 closed.Set()
+                                                                             End Sub)
+                                                                    closed.Wait(10000)
+                                                                End Using
+                                                            End Sub
         End If
         Dim failure As Exception = Nothing
         Using done As New Threading.ManualResetEventSlim
@@ -113,6 +125,18 @@ Public Module ui
             w.WriteLine(0)
             For ch As Integer = 1 To 4
                 w.WriteLine("CH" & ch)
+            Next
+        End Using
+        Return file
+    End Function
+
+    ' The simulated device's input pins, in the program's "Export waveforms as CSV" format.
+    Public Function write_csv(ByVal name As String, ByVal rows As Integer, ByVal levels As Func(Of Integer, Integer, Integer)) As String
+        Dim file As String = temp_file(name)
+        Using w As New StreamWriter(file)
+            w.WriteLine("""T [ms]"",""CH1"",""CH2"",""CH3"",""CH4""")
+            For k As Integer = 0 To rows - 1
+                w.WriteLine("""" & k & """,""" & levels(0, k) & """,""" & levels(1, k) & """,""" & levels(2, k) & """,""" & levels(3, k) & """")
             Next
         End Using
         Return file

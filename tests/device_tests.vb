@@ -1,0 +1,146 @@
+' Captures from the simulated SCANALOGIC-2 through the program's own start, stop and workers.
+Public Class device_tests
+    Private Shared Function device() As ScanaStudio.form_scanalogic2
+        Return ScanaStudio.My.MyProject.Forms.form_scanalogic2
+    End Function
+
+    ' Plugs the device in: the auto-connect timer finds it and stops.
+    Private Shared Function plug(ByVal input As String) As ScanaStudio.Form1
+        Environment.SetEnvironmentVariable("SCANALOGIC2_INPUT", input)
+        Dim form As ScanaStudio.Form1 = ui.main()
+        form.timer_auto_connect.Enabled = True
+        ui.pump(3000, Function() Not form.timer_auto_connect.Enabled)
+        Return form
+    End Function
+
+    ' Sets the capture up as the device panel does, starts it and waits for the workers.
+    Private Shared Sub capture(ByVal input As String, ByVal rate As Integer, ByVal depth As Integer, ByVal trigger As Integer, ByVal channel As Integer, Optional ByVal mode As Integer = 0)
+        Dim form As ScanaStudio.Form1 = plug(input)
+        device().sampling_rate_combo.SelectedIndex = rate
+        device().sampling_depth.SelectedIndex = depth
+        device().trigger_type.SelectedIndex = trigger
+        device().trigger_channel_combo.SelectedIndex = channel
+        ' A position whose pre-trigger count is whole units of 8 samples, as the device counts them.
+        For position As Integer = device().trigger_position.Maximum \ 5 To device().trigger_position.Maximum
+            If (9920 * position) Mod (8 * device().trigger_position.Maximum) = 0 Then
+                device().trigger_position.Value = position
+                Exit For
+            End If
+        Next
+        device().after_trigger_delay.Text = "0"
+        device().data_direction_combo.SelectedIndex = mode
+        device().add_trig_marker.Checked = True
+        form.marker_count = 0
+        form.sl2_start()
+        ui.pump(30000, Function() Not form.BackgroundWorker1.IsBusy And Not form.bg_load_play_back_data.IsBusy And Not form.current_device_busy)
+    End Sub
+
+    Private Shared Function edge_input(ByVal channel As Integer, ByVal row As Integer) As String
+        Return ui.write_csv("edge.csv", 40000, Function(ch, k) If(ch = channel, If(k >= row, 1, 0), If(ch = 3, (k \ 7) Mod 2, 0)))
+    End Function
+
+    <Fact>
+    Public Sub an_unplugged_device_is_offline_and_refuses_to_capture()
+        ui.run(Sub()
+                   Environment.SetEnvironmentVariable("SCANALOGIC2_INPUT", Nothing)
+                   Dim form As ScanaStudio.Form1 = ui.main()
+                   form.check_device()
+                   Assert.False(form.device_online)
+                   Assert.True(form.timer_auto_connect.Enabled)
+                   ui.messages.Clear()
+                   form.sl2_start()
+                   Assert.Contains(ui.messages, Function(m) m.Contains("No device found"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub a_plugged_device_shows_its_information()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = plug(edge_input(1, 5000))
+                   Assert.True(form.device_online)
+                   Assert.False(form.timer_auto_connect.Enabled)
+                   Assert.Equal("1300000000", device().serial_n.Text)
+                   Assert.Contains("1.2", device().Label_device_fwv.Text)
+                   Assert.True(device().after_trigger_delay.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub a_capture_puts_the_trigger_edge_at_the_trig_marker_and_saves_last_capture()
+        ui.run(Sub()
+                   Dim last As String = AppDomain.CurrentDomain.BaseDirectory & "last_capture.sst"
+                   If File.Exists(last) Then File.Delete(last)
+                   capture(edge_input(1, 5000), 4, 0, 1, 2)
+                   Dim form As ScanaStudio.Form1 = ui.main()
+                   Dim pre As Integer = form.n_pre_trigger_samples
+                   Assert.Equal(9920, form.n_samples_v2)
+                   Assert.Equal(0, ScanaStudio.general_functions.plot(1, pre - 1))
+                   Assert.Equal(1, ScanaStudio.general_functions.plot(1, pre))
+                   Assert.Equal("TRIG", form.markers_names(form.index_of_trigger_marker))
+                   Assert.Equal(pre, form.markers(form.index_of_trigger_marker))
+                   Assert.True(File.Exists(last))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub each_trigger_type_aligns_its_own_edge()
+        ui.run(Sub()
+                   ' falling on CH3, then a change on any channel, at another rate and depth
+                   capture(ui.write_csv("falling.csv", 40000, Function(ch, k) If(ch = 2 And k < 3000, 1, 0)), 7, 1, 0, 3)
+                   Dim pre As Integer = ui.main().n_pre_trigger_samples
+                   Assert.Equal(19840, ui.main().n_samples_v2)
+                   Assert.Equal(1, ScanaStudio.general_functions.plot(2, pre - 1))
+                   Assert.Equal(0, ScanaStudio.general_functions.plot(2, pre))
+                   capture(ui.write_csv("change.csv", 40000, Function(ch, k) If(ch = 0 And k >= 8000, 1, 0)), 4, 0, 2, 0)
+                   pre = ui.main().n_pre_trigger_samples
+                   Assert.Equal(0, ScanaStudio.general_functions.plot(0, pre - 1))
+                   Assert.Equal(1, ScanaStudio.general_functions.plot(0, pre))
+                   ' no trigger: the first row is the first sample
+                   capture(ui.write_csv("none.csv", 40000, Function(ch, k) If(ch = 0 And k >= 10, 1, 0)), 4, 0, 3, 0)
+                   Assert.Equal(0, ScanaStudio.general_functions.plot(0, 9))
+                   Assert.Equal(1, ScanaStudio.general_functions.plot(0, 10))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub stop_aborts_a_capture_waiting_for_its_trigger()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = plug(ui.write_csv("flat.csv", 100, Function(ch, k) 0))
+                   device().trigger_type.SelectedIndex = 1
+                   device().trigger_channel_combo.SelectedIndex = 1
+                   device().data_direction_combo.SelectedIndex = 0
+                   form.sl2_start()
+                   ui.pump(2500)
+                   Assert.True(form.BackgroundWorker1.IsBusy)
+                   form.sl2_stop(True)
+                   ui.pump(5000, Function() Not form.BackgroundWorker1.IsBusy)
+                   Assert.False(form.BackgroundWorker1.IsBusy)
+                   Assert.True(form.abort)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub an_output_mode_sends_the_drawn_outputs_and_captures_the_inputs()
+        ui.run(Sub()
+                   Dim output As String = ui.temp_file("out.csv")
+                   Environment.SetEnvironmentVariable("SCANALOGIC2_OUTPUT", output)
+                   Dim form As ScanaStudio.Form1 = ui.main()
+                   device().sampling_depth.SelectedIndex = 0
+                   For k As Integer = 0 To 9919
+                       ScanaStudio.general_functions.plot(0, k) = (k \ 10) Mod 2
+                       ScanaStudio.general_functions.plot(1, k) = (k \ 25) Mod 2
+                   Next
+                   ScanaStudio.general_functions.rebuild_brute_samples()
+                   form.playback_data_sent = False
+                   capture(ui.write_csv("inputs.csv", 40000, Function(ch, k) If(ch = 3, (k \ 40) Mod 2, 0)), 4, 0, 3, 0, 2)
+                   Environment.SetEnvironmentVariable("SCANALOGIC2_OUTPUT", Nothing)
+                   Dim rows As String() = File.ReadAllLines(output)
+                   Assert.Equal(9921, rows.Length)
+                   Assert.Equal("""0.035"",""1"",""1"",""0"",""0""", rows(36))
+                   Assert.Equal("""0.011"",""1"",""0"",""0"",""0""", rows(12))
+                   Assert.Equal(1, ScanaStudio.general_functions.plot(3, 45))
+                   Assert.Equal(0, ScanaStudio.general_functions.plot(3, 85))
+                   device().data_direction_combo.SelectedIndex = 0
+               End Sub)
+    End Sub
+End Class
