@@ -52,6 +52,7 @@ Partial Public Class Form_sl2_gen
 		discard = False
 		
 		temporary_data_holder = brute_serial_data
+		If Not temporary_data_holder.EndsWith(vbLf) Then temporary_data_holder &= vbLf ' the last line ends like the others
 		
 		If temporary_data_holder.Length = 0 Then
 			Return discard
@@ -317,6 +318,10 @@ Partial Public Class Form_sl2_gen
 											
 											If uart_parity = "E" Then
 												If IsEven(uart_parity_cpt) Then
+													bit_table(bit_count, 0) = bit_polarity(polarity, 0)
+													bit_table(bit_count, 1) = bit_period
+													bit_table(bit_count, 2) = uart_bit_count
+													bit_count = bit_count + 1
 													
 												Else
 													bit_table(bit_count, 0) = bit_polarity(polarity, 1)
@@ -333,6 +338,10 @@ Partial Public Class Form_sl2_gen
 													bit_table(bit_count, 2) = uart_bit_count
 													bit_count = bit_count + 1
 												Else
+													bit_table(bit_count, 0) = bit_polarity(polarity, 0)
+													bit_table(bit_count, 1) = bit_period
+													bit_table(bit_count, 2) = uart_bit_count
+													bit_count = bit_count + 1
 													
 												End If
 											End If
@@ -400,7 +409,7 @@ Partial Public Class Form_sl2_gen
 														End If
 													Else
 														pos = InStr(1, str_line, "b")
-														If pos And Not pos = 0 Then
+														If pos = 1 Then
 															pos = pos + "b".Length
 															numstr = Trim(Microsoft.VisualBasic.Mid(str_line, pos, str_line.Length - pos))
 															If numstr.Length = 0 Then
@@ -587,6 +596,10 @@ Partial Public Class Form_sl2_gen
 
 																		If uart_parity = "E" Then
 																			If IsEven(uart_parity_cpt) Then
+																				bit_table(bit_count, 0) = bit_polarity(polarity, 0)
+																				bit_table(bit_count, 1) = bit_period
+																				bit_table(bit_count, 2) = uart_bit_count
+																				bit_count = bit_count + 1
 
 																			Else
 																				bit_table(bit_count, 0) = bit_polarity(polarity, 1)
@@ -603,6 +616,10 @@ Partial Public Class Form_sl2_gen
 																				bit_table(bit_count, 2) = uart_bit_count
 																				bit_count = bit_count + 1
 																			Else
+																				bit_table(bit_count, 0) = bit_polarity(polarity, 0)
+																				bit_table(bit_count, 1) = bit_period
+																				bit_table(bit_count, 2) = uart_bit_count
+																				bit_count = bit_count + 1
 
 																			End If
 																		End If
@@ -687,6 +704,10 @@ Partial Public Class Form_sl2_gen
 
 																			If uart_parity = "E" Then
 																				If IsEven(uart_parity_cpt) Then
+																					bit_table(bit_count, 0) = bit_polarity(polarity, 0)
+																					bit_table(bit_count, 1) = bit_period
+																					bit_table(bit_count, 2) = uart_bit_count
+																					bit_count = bit_count + 1
 
 																				Else
 																					bit_table(bit_count, 0) = bit_polarity(polarity, 1)
@@ -703,6 +724,10 @@ Partial Public Class Form_sl2_gen
 																					bit_table(bit_count, 2) = uart_bit_count
 																					bit_count = bit_count + 1
 																				Else
+																					bit_table(bit_count, 0) = bit_polarity(polarity, 0)
+																					bit_table(bit_count, 1) = bit_period
+																					bit_table(bit_count, 2) = uart_bit_count
+																					bit_count = bit_count + 1
 
 																				End If
 																			End If

@@ -12,6 +12,81 @@ Partial Public Class Form_sl2_gen
         plot(channel, sample) = val
     End Sub
 
+    ''' <summary>
+    ''' Builds each signal of gen_signals into plot on its channel: samples 0 to
+    ''' gen_form_sampling_depth at gen_sample_period_ms, as Timer1_Tick reads them. Frequencies are
+    ''' in kHz, so a time in ms times a frequency counts periods (rounded to 1E-9, so that sums of
+    ''' sample periods land on whole periods). A serial script that does not
+    ''' parse is reported and its channel left as it was.
+    ''' </summary>
+    Private Sub bg_generate_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bg_generate.DoWork
+        Dim k, row, last As Integer
+        Dim t, phase As Double
+        For Each signal As gen_signal In gen_signals
+            Select Case signal.type
+                Case gen_sig_type.PWM
+                    With signal.pwm
+                        For k = 0 To gen_form_sampling_depth
+                            t = k * gen_sample_period_ms
+                            ' Each carrier period takes the duty that the envelope has at its start.
+                            phase = Floor(Round(t * .carrier_freq, 9)) / .carrier_freq * .env_freq + .lag / 360
+                            merge_data(signal.channel, k, If(Round(Round(t * .carrier_freq, 9) Mod 1, 9) < Round(.duty_min + (.duty_max - .duty_min) * envelope(.wave_form_index, phase), 9), 1, 0))
+                        Next
+                    End With
+                Case gen_sig_type.FM
+                    With signal.fm
+                        phase = 0
+                        For k = 0 To gen_form_sampling_depth
+                            merge_data(signal.channel, k, If(Round(Round(phase, 9) Mod 1, 9) < .duty / 100, 1, 0))
+                            phase += gen_sample_period_ms * (.carrier_freq_min + (.carrier_freq_max - .carrier_freq_min) * envelope(.wave_form_index, k * gen_sample_period_ms * .env_freq + .lag / 360))
+                        Next
+                    End With
+                Case gen_sig_type.SERIAL
+                    If process_serial_text(signal.serial.data_script) Then
+                        bg_generate.ReportProgress(0)
+                        Continue For
+                    End If
+                    ' Each row lasts one bit at its own rate, in bit/s.
+                    k = 0
+                    t = 0
+                    For row = 0 To bit_count - 1
+                        If bit_table(row, 1) = 0 Then
+                            syntax_last_error = "Bit rate or period error, or undefined bit rate or period"
+                            bg_generate.ReportProgress(0)
+                            Exit For
+                        End If
+                        t += 1000 / bit_table(row, 1)
+                        last = Min(gen_form_sampling_depth, CInt(t / gen_sample_period_ms))
+                        While k < last
+                            merge_data(signal.channel, k, bit_table(row, 0))
+                            k += 1
+                        End While
+                    Next
+                    ' The line stays at its last level.
+                    While k <= gen_form_sampling_depth And row = bit_count And bit_count > 0
+                        merge_data(signal.channel, k, bit_table(bit_count - 1, 0))
+                        k += 1
+                    End While
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The envelope, 0 to 1, at a phase counted in envelope periods: sine, triangle or sawtooth as
+    ''' the waveform combos list them.
+    ''' </summary>
+    Private Function envelope(ByVal wave_form_index As Integer, ByVal phase As Double) As Double
+        phase -= Floor(phase)
+        Select Case wave_form_index
+            Case 1
+                Return 1 - Abs(2 * phase - 1)
+            Case 2
+                Return phase
+            Case Else
+                Return (Sin(2 * PI * phase) + 1) / 2
+        End Select
+    End Function
+
     Private Sub bg_generate_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bg_generate.ProgressChanged
         ' Any progress report from the worker is shown as a parameter error, so the worker must
         ' not report ordinary progress.

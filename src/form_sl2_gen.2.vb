@@ -626,6 +626,7 @@ Partial Public Class Form_sl2_gen
         ' FM duty is stored as a whole percent, while PWM duty is stored as a fraction of 1.
         gen_signals(i).fm.duty = fm_duty_scroll.Value
         gen_signals(i).fm.lag = fm_lag_scroll.Value
+        gen_signals(i).fm.wave_form_index = fm_waveform_combo.SelectedIndex
 
 
         data_builder_modified = True

@@ -56,15 +56,17 @@ Partial Public Class Form_sl2_gen
                 ' 2500). Any value outside the bar's Minimum..Maximum range throws
                 ' ArgumentOutOfRangeException.
                 pwm_carrier_freq.Value = gen_signals(gen_list.SelectedIndex).pwm.carrier_freq * 1000
+                pwm_envelope_freq.Maximum = pwm_carrier_freq.Value / 10 ' the envelope's bound for this carrier
                 pwm_envelope_freq.Value = gen_signals(gen_list.SelectedIndex).pwm.env_freq * 1000
 
                 ' Duty is scaled by 100 here (0.25 becomes 25), while fm.duty and both lags are
                 ' loaded unscaled.
                 pwm_duty_min.Value = gen_signals(gen_list.SelectedIndex).pwm.duty_min * 100
                 pwm_duty_max.Value = gen_signals(gen_list.SelectedIndex).pwm.duty_max * 100
+                ' The lag is loaded first: the combo's handler stores every control into the signal.
                 ' SelectedIndex must be below the combo's item count or the assignment throws.
-                wavefrom_combo.SelectedIndex = gen_signals(gen_list.SelectedIndex).pwm.wave_form_index
                 pwm_lag.Value = gen_signals(gen_list.SelectedIndex).pwm.lag
+                wavefrom_combo.SelectedIndex = gen_signals(gen_list.SelectedIndex).pwm.wave_form_index
 
                 l = ch_pwm
                 ' The channel is shifted by one: -1 gives white, and 0..3 pick setting_c_ch(0..3).

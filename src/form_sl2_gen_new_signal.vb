@@ -179,6 +179,7 @@ signal_slot_found:
                 gen_signals(i).fm.env_freq = f.fm_env_freq.Value / 1000.0#
                 gen_signals(i).fm.duty = f.fm_duty_scroll.Value
                 gen_signals(i).fm.lag = f.fm_lag_scroll.Value
+                gen_signals(i).fm.wave_form_index = f.fm_waveform_combo.SelectedIndex
             Else
                 gen_signals(i).type_str = "Simple signal"
                 gen_signals(i).fm.carrier_freq_max = f.fm_carrier_f_max.Value / 1000.0#

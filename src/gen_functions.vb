@@ -22,6 +22,7 @@ Module gen_functions
         Dim byte_index As Double
         For i = 0 To gen_signals.Length - 1 'mark all software generated channels as not used
             gen_signals(i).type = gen_sig_type.NONE
+            If gen_signals(i).type_str = "" Then Continue For ' the empty placeholder holds no channel
             ' The bound is inclusive, so n_samples_v2 + 1 plot entries are zeroed per channel.
             For j = 0 To Form1.n_samples_v2
 
