@@ -468,13 +468,11 @@ dgi:
         waveform_t = waveform_sw.ElapsedMilliseconds
 
         If ts_fft.Checked = False Then
-            ' Assumes active_decoders has at least 8 entries. Empty and "maple" ids are passed
-            ' over.
+            ' Assumes active_decoders has at least 8 entries. Empty ids are passed over.
             For i = 0 To 7
                 If active_decoders(i).alpha_level > 0 Then
                     a_decoder_id = active_decoders(i).id
                     If a_decoder_id = "" Then
-                    ElseIf a_decoder_id = "maple" Then
                     Else
                         draw_decoder(i)
                     End If

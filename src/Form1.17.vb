@@ -580,6 +580,42 @@ after_error_handling:
         ToolStripSplitButton3_ButtonClick(sender, e)
     End Sub
 
+    ''' <summary>
+    ''' Writes dec_report.htm, the page of the decoding report window: each active decoder's name
+    ''' and channels, then each of its entries' time and text. While "Always display" is checked,
+    ''' the window then shows it.
+    ''' </summary>
+    Public Sub write_decoding_report()
+        Dim i, j, ch As Integer
+        Dim text As String
+        Using report As New System.IO.StreamWriter(AppDomain.CurrentDomain.BaseDirectory & "dec_report.htm", False)
+            report.WriteLine("<html><head><title>Decoding report</title></head><body>")
+            For i = 0 To 7
+                If active_decoders(i).id <> "" Then
+                    text = ""
+                    For ch = 0 To 7
+                        If active_decoders(i).channels_used(ch) Then text &= " CH" & (ch + 1).ToString
+                    Next
+                    report.WriteLine("<h2>" & dec_name(active_decoders(i).id) & " on" & text & "</h2><table>")
+                    j = 0
+                    While active_decoders(i).std_bytes(j).start_sample <> active_decoders(i).std_bytes(j).stop_sample
+                        With active_decoders(i).std_bytes(j).dec_text(0)
+                            text = .pre_txt & If(dec_show_in_hex.Checked, .txt_hex, .txt_decimal) & .post_text
+                        End With
+                        report.WriteLine("<tr><td>" & get_formated_time2(active_decoders(i).std_bytes(j).start_sample * sample_period_ms) & "</td><td>" & System.Net.WebUtility.HtmlEncode(text) & "</td></tr>")
+                        j += 1
+                    End While
+                    report.WriteLine("</table>")
+                End If
+            Next
+            report.WriteLine("</body></html>")
+        End Using
+        If AlwaysDisplaToolStripMenuItem.Checked Then
+            Form_report.Show()
+            Form_report.WebBrowser1.Navigate(AppDomain.CurrentDomain.BaseDirectory & "dec_report.htm")
+        End If
+    End Sub
+
     Private Sub ToolStripMenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click
         MsgBox("un implemented tool strip 9")
     End Sub

@@ -484,8 +484,6 @@ Partial Public Class Form1
                     Select Case active_decoders(i).id
                         Case ""
                             'do nothing
-                        Case "maple"
-                            'particular case handled by maple handler
                         Case Else
                             draw_decoder(i)
                     End Select

@@ -86,6 +86,7 @@ Partial Public Class Form1
         form_dec.baud_rate_incorrect_warning.Checked = uart_warning
         form_dec.can_baud_rate_incorrect_warning.Checked = can_warning
         reorganise_active_enc_list()
+        write_decoding_report()
         drawing_changed = True
         redraw_frontbuffer = True
     End Sub

@@ -22,6 +22,7 @@ Partial Public Class form_dec
             manchester_ch.SelectedIndex = manchester_decoders(ref_n_dec).channel
             man_biphase.Checked = manchester_decoders(ref_n_dec).biphase
             manchester_transistion10.Checked = manchester_decoders(ref_n_dec).logic10
+            manchester_transistion01.Checked = Not manchester_decoders(ref_n_dec).logic10
         End If
 
         Dim ch As Integer = manchester_ch.SelectedIndex

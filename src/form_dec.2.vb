@@ -6,7 +6,8 @@ Partial Public Class form_dec
     '--------------------------------------------
     Public add_dec_selected_step As Integer
 
-    Private Sub form_dec_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub form_dec_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
+        If Not Visible Then Exit Sub ' closing only hides the wizard, so each opening sets it up again
         Me.Width = 320
         recover_chk.Checked = False
         text_baud.Text = "9600"
@@ -82,6 +83,7 @@ Partial Public Class form_dec
                     manchester_ch.SelectedIndex = manchester_decoders(active_decoders(dec_to_edit).n).channel
                     man_biphase.Checked = manchester_decoders(active_decoders(dec_to_edit).n).biphase
                     manchester_transistion10.Checked = manchester_decoders(active_decoders(dec_to_edit).n).logic10
+                    manchester_transistion01.Checked = Not manchester_decoders(active_decoders(dec_to_edit).n).logic10
 
             End Select
             add_dec_selected_step = 1 'go to second step because we already have chosen a decoder
@@ -99,6 +101,7 @@ Partial Public Class form_dec
         If dec_to_edit > (-1) Then is_edit = True
         Select Case add_dec_selected_step
             Case 0 'tree view
+                If tree_dec.SelectedNode Is Nothing Then Exit Select ' no protocol chosen yet
                 add_dec_selected_step += 1
             Case 1 'decoder parameters
                 the_function_name = "decode_" & tree_dec.SelectedNode.Name
@@ -112,6 +115,7 @@ Partial Public Class form_dec
                     ' one.
                     dec_to_edit = -1
                     Form1.reorganise_active_enc_list()
+                    Form1.write_decoding_report()
                     Me.Close()
                     Call Form1.Form1_Resize(sender, e)
                 End If
@@ -245,20 +249,19 @@ Partial Public Class form_dec
 
     '------------------------------------------------------------------------------------------------
     Public Sub remove_decoder_active_list(ByVal active_dec As Integer)
-        Dim i, channels As Integer
+        Dim i As Integer
         ' Slots 0 to 7 form a packed list, and removing one moves every later entry down one
-        ' place. The last slot has nothing behind it, so its id is emptied, which marks it free,
-        ' and its channel flags are cleared.
-        If active_dec < 7 Then
-            For i = active_dec To 6
-                active_decoders(i) = active_decoders(i + 1)
-            Next i
-        Else
-            active_decoders(7).id = ""
-            For channels = 0 To 7
-                active_decoders(7).channels_used(channels) = False
-            Next channels
-        End If
+        ' place. The last slot is emptied, which marks it free.
+        For i = active_dec To 6
+            active_decoders(i) = active_decoders(i + 1)
+        Next i
+        ' The copies share their arrays, so the emptied last slot gets arrays of its own.
+        active_decoders(7).id = ""
+        active_decoders(7).channels_used = New Boolean(8) {}
+        active_decoders(7).std_bytes = New std_byte(Form1.DEC_N_STD_BYTES) {}
+        For i = 0 To Form1.DEC_N_STD_BYTES
+            active_decoders(7).std_bytes(i).dec_text = New decoder_text(3) {}
+        Next
         Form1.reorganise_active_enc_list()
         redraw_frontbuffer = True
     End Sub

@@ -160,6 +160,7 @@ skip_id_decoder:
         data_ch = sdckb_combo.SelectedIndex
         Dim tmp2 As Integer = 0
         n = 0
+        Array.Clear(maple_decoders(current_n_decoder).bytes, 0, maple_decoders(current_n_decoder).bytes.Length) ' no record of an earlier decode is read
         Dim nlength As Integer = 0
         Dim d As Integer = 0
         Dim bit_count_bytes As Integer = 0
@@ -418,6 +419,39 @@ decoding_done:
         ' This is the number of records written, so valid records are indexes 0 to decoded_packets
         ' - 1.
         maple_decoders(current_n_decoder).decoded_packets = tmp2
+        ' The records become the slot's entries, drawn as every decoder's are: each header, byte and
+        ' frame end (with its checksum) in sample order.
+        clear_previous_dec_text(n_dec)
+        Dim entry As Integer = 0
+        With maple_decoders(current_n_decoder)
+            For record As Integer = 0 To tmp2 - 1
+                Dim e As Integer = entry
+                If .bytes(clk_ch, 2, record) > 0 And .bytes(clk_ch, 3, record) > .bytes(clk_ch, 2, record) Then
+                    active_decoders(n_dec).std_bytes(e).start_sample = .bytes(clk_ch, 2, record)
+                    active_decoders(n_dec).std_bytes(e).stop_sample = .bytes(clk_ch, 3, record)
+                    active_decoders(n_dec).std_bytes(e).dec_text(0) = generate_decoder_text_for_a_byte(.bytes(clk_ch, 4, record), True, True, True, True)
+                    active_decoders(n_dec).std_bytes(e).dec_text(1) = generate_decoder_text_for_a_byte(.bytes(clk_ch, 4, record), True, True, False, True)
+                ElseIf .bytes(clk_ch, 6, record) > .bytes(clk_ch, 5, record) Then
+                    active_decoders(n_dec).std_bytes(e).start_sample = .bytes(clk_ch, 5, record)
+                    active_decoders(n_dec).std_bytes(e).stop_sample = .bytes(clk_ch, 6, record)
+                    active_decoders(n_dec).std_bytes(e).dec_text(0).pre_txt = If(.bytes(clk_ch, 10, record) = -1, "END (checksum OK)", "END (CHECKSUM ERROR)")
+                    active_decoders(n_dec).std_bytes(e).dec_text(1).pre_txt = If(.bytes(clk_ch, 10, record) = -1, "END", "END!")
+                    active_decoders(n_dec).std_bytes(e).dec_text(2).pre_txt = If(.bytes(clk_ch, 10, record) = -1, "E", "E!")
+                    active_decoders(n_dec).std_bytes(e).dec_text(3).pre_txt = If(.bytes(clk_ch, 10, record) = -1, "E", "!")
+                ElseIf .bytes(clk_ch, 1, record) > .bytes(clk_ch, 0, record) Then
+                    active_decoders(n_dec).std_bytes(e).start_sample = .bytes(clk_ch, 0, record)
+                    active_decoders(n_dec).std_bytes(e).stop_sample = .bytes(clk_ch, 1, record)
+                    active_decoders(n_dec).std_bytes(e).dec_text(0).pre_txt = "HEADER"
+                    active_decoders(n_dec).std_bytes(e).dec_text(1).pre_txt = "HEAD"
+                    active_decoders(n_dec).std_bytes(e).dec_text(2).pre_txt = "H"
+                    active_decoders(n_dec).std_bytes(e).dec_text(3).pre_txt = "H"
+                Else
+                    Continue For
+                End If
+                active_decoders(n_dec).std_bytes(e).ch = clk_ch
+                inc_std_byte(entry, n_dec)
+            Next
+        End With
 
         Form1.drawing_changed = True
         show_maple.Enabled = True

@@ -292,8 +292,8 @@ loop_find_a_bit:
                         'ACK FROM SLAVE (0)
                         active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(0).pre_txt = "ACKNOWLEDGE FROM SLAVE"
                         active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(1).pre_txt = "ACKNOWLEDGE"
-                        active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(1).pre_txt = "ACK"
-                        active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(2).pre_txt = "A"
+                        active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(2).pre_txt = "ACK"
+                        active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(3).pre_txt = "A"
                     Else
                         'NO ACK FROM SLAVE (1)
                         active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(0).pre_txt = "NO ACKNOWLEDGE!"
@@ -366,8 +366,8 @@ loop_find_other_bits:
                         'ACK FROM SLAVE (0)
                         active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(0).pre_txt = "ACKNOWLEDGE FROM SLAVE"
                         active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(1).pre_txt = "ACKNOWLEDGE"
-                        active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(1).pre_txt = "ACK"
-                        active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(2).pre_txt = "A"
+                        active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(2).pre_txt = "ACK"
+                        active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(3).pre_txt = "A"
                     Else
                         'NO ACK FROM SLAVE (1)
                         active_decoders(dec_to_edit_temp).std_bytes(byte_index).dec_text(0).pre_txt = "NO ACKNOWLEDGE!"

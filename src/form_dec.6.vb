@@ -193,6 +193,8 @@ Partial Public Class form_dec
                         Exit For
                     End If
                 Next
+                ' No break before the end of the samples: the last frame is done.
+                If (sample >= Form1.n_samples_v2) Then Exit While
 
                 For st = sample To Form1.n_samples_v2
                     sample = st
@@ -492,9 +494,6 @@ Partial Public Class form_dec
         lin_show.Enabled = True
         lin_show.Checked = True
         Form1.drawing_changed = True
-
-        show_spi_decoding.Enabled = True
-        show_spi_decoding.Checked = True
 
         Return True
     End Function

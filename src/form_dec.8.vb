@@ -66,13 +66,13 @@ Partial Public Class form_dec
         Dim g3 As Integer
         Dim g2 As Integer
         For g3 = 0 To 7
-            If (lin_decoders(g3).used = True) And (lin_decoders(g3).channel <> channel) Then
+            If (can_decoders(g3).used = True) And (can_decoders(g3).channel <> channel) Then
                 'possibility that decoder is still used even 
                 For g2 = 0 To 7
                     If active_decoders(g2).id = current_decoder And active_decoders(g2).n = g3 Then GoTo next_decoder
                 Next
             End If
-            lin_decoders(g3).used = False
+            can_decoders(g3).used = False
 next_decoder:
         Next
 
@@ -80,9 +80,9 @@ next_decoder:
         active_decoders(dec_n).id = current_decoder
 
         For z = 0 To 7
-            If lin_decoders(z).used = False Then
+            If can_decoders(z).used = False Then
                 active_decoders(dec_n).n = z
-                lin_decoders(z).used = True
+                can_decoders(z).used = True
                 Exit For
             End If
         Next
@@ -197,6 +197,8 @@ begin_frame_process:
                 Exit For
             End If
         Next
+        ' No start of frame before the end of the samples: the last frame is done.
+        If i > Form1.n_samples_v2 Then Return True
         ' The next entry (the ID) starts where SOF ends. Its stop sample is set once the
         ' header is complete.
         active_decoders(dec_n).std_bytes(n_std_bytes).start_sample = sample_start + sample_period + 1

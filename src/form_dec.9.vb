@@ -42,6 +42,10 @@ Partial Public Class form_dec
             MsgBox("Please select at least 1 channel to decode.", MsgBoxStyle.OkOnly, "SCANALOGIC 2")
             Return False
         End If
+        If Val(text_baud.Text) < 1 Then
+            MsgBox("Please define a BAUD rate first", MsgBoxStyle.OkOnly, "SCANALOGIC 2")
+            Return False
+        End If
         Dim auto_detected_baud As MsgBoxResult
         If baud_rate_incorrect_warning.Checked Then
             ' The Yes/No answer is kept here and only applied to text_baud after the decoder slots
@@ -49,10 +53,6 @@ Partial Public Class form_dec
             If (CInt(text_baud.Text) <> detect_baud(dec_line)) Then
                 auto_detected_baud = MsgBox("The data you are trying to decode seem to be in " & detect_baud(dec_line).ToString & " BAUD" & vbCrLf & "Use this BAUD rate?", MsgBoxStyle.YesNo, "SCANALOGIC 2")
             End If
-        End If
-        If Val(text_baud.Text) < 1 Then
-            MsgBox("Please define a BAUD rate first", MsgBoxStyle.OkOnly, "SCANALOGIC 2")
-            Return False
         End If
         Dim baud, t_sample_period As Object
         Dim bits_per_trans As Integer

@@ -230,6 +230,7 @@ Module general_functions
                 active_decoders(active_dec).std_bytes(i).dec_text(j).post_text = ""
                 active_decoders(active_dec).std_bytes(i).dec_text(j).txt_decimal = "" 'contains the value to display in decimal
                 active_decoders(active_dec).std_bytes(i).dec_text(j).txt_hex = "" 'contains the value to display in hexadecimal format (X-SHORT)
+                active_decoders(active_dec).std_bytes(i).dec_text(j).asci_chr_equiv = ""
             Next
 
         Next
