@@ -80,7 +80,7 @@ Partial Public Class Form1
 
         ' Averages grid and background colours; dividing by 512 keeps the sum of two 0..255 values
         ' inside 0..1 (255 + 255 gives 0.996).
-        Gl.glColor4f((setting_c_grid(current_profile).R + setting_c_bg(current_profile).R) / 512.0, (setting_c_grid(current_profile).G + setting_c_bg(current_profile).G) / 512.0, (setting_c_grid(current_profile).B + setting_c_bg(current_profile).B) / 512.0, 1.0)
+        Gl.glColor4f((CInt(setting_c_grid(current_profile).R) + setting_c_bg(current_profile).R) / 512.0, (CInt(setting_c_grid(current_profile).G) + setting_c_bg(current_profile).G) / 512.0, (CInt(setting_c_grid(current_profile).B) + setting_c_bg(current_profile).B) / 512.0, 1.0)
         Gl.glVertex2f(leg_vertice1.X, leg_vertice1.Y)
         Gl.glVertex2f(leg_vertice1.X, leg_vertice2.Y)
 

@@ -93,11 +93,11 @@ Partial Public Class Form1
             Dim currentLine As String
 
             Dim fstring As String = fileReader.ReadToEnd()
-            If (InStr(fstring, "scanastudio workspace]") > 1) Then
+            If (InStr(fstring, "scanastudio workspace]", CompareMethod.Text) > 1) Then
                 form_wait.busy_start(Me, "Loading previous workspace..." & vbCrLf & "Loading signals information", 50)
 
                 fileReader.Close()
-                file_system.load_workspace(OpenFileDialog1.FileName)
+                file_system.load_workspace(If(load_from_gz, file_bck, OpenFileDialog1.FileName)) ' it reads the compressed file itself
             Else
 
                 Dim coma_pos As Integer

@@ -443,9 +443,9 @@ no_roundrect:
                         Dim r_bg, g_bg, b_bg As Double
                         ' Dividing the sum by 512 gives the mean of the two normalized components,
                         ' e.g. channel 200 and background 40 give 240 / 512 = 0.47.
-                        r_bg = ((pen_ch(ch).Color.R + setting_c_bg(current_profile).R) / 512)
-                        g_bg = ((pen_ch(ch).Color.G + setting_c_bg(current_profile).G) / 512)
-                        b_bg = ((pen_ch(ch).Color.B + setting_c_bg(current_profile).B) / 512)
+                        r_bg = ((CInt(pen_ch(ch).Color.R) + setting_c_bg(current_profile).R) / 512)
+                        g_bg = ((CInt(pen_ch(ch).Color.G) + setting_c_bg(current_profile).G) / 512)
+                        b_bg = ((CInt(pen_ch(ch).Color.B) + setting_c_bg(current_profile).B) / 512)
                         Gl.glColor4f(r_bg, g_bg, b_bg, alpha)
 
                     Else

@@ -20,7 +20,7 @@ Module file_system
             Dim ind_close As Integer
             ind_close = InStr(index2 + 1, line, ")")
 
-            val_str = Mid(line, ind_close + 1)
+            val_str = Mid(line, ind_close + 2) ' the value follows one space
 
             Dim param0 As String
             param0 = Mid(line, index2 + 1, ind_close - index2 - 1)
@@ -31,7 +31,7 @@ Module file_system
             var_str = Mid(line, index1 + 1, index2 - index1 - 1)
             Dim ind_close As Integer
             ind_close = InStr(index2 + 1, line, ")")
-            val_str = Mid(line, ind_close + 1)
+            val_str = Mid(line, ind_close + 2)
             ind_close = InStr(index2 + 1, line, ",")
             Dim param0 As String
             param0 = Mid(line, index2 + 1, ind_close - index2 - 1)

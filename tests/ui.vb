@@ -6,6 +6,9 @@ Public Module ui
     Private ui_thread As Threading.Thread
     Public messages As New List(Of String)
     Public answer As DialogResult = DialogResult.OK
+    ' The file name typed into the next file dialog; Nothing cancels it.
+    Public file_answer As String
+    Public file_type As Integer ' the filter to choose, counted from 1; 0 keeps the program's
 
     Public Sub run(ByVal action As Action)
         If ui_thread Is Nothing Then
@@ -60,7 +63,21 @@ Public Module ui
     End Function
 
     Private Sub answer_message_boxes(ByVal sender As Object, ByVal e As EventArgs)
+        Const hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         For Each f As Form In Application.OpenForms
+            If f.GetType().Name = "DialogForm" AndAlso f.Visible Then
+                Dim dialog As Object = f.GetType().GetField("owner", hidden).GetValue(f)
+                If TypeOf dialog Is FileDialog Then
+                    If file_answer Is Nothing Then
+                        CType(GetType(FileDialog).GetField("cancelButton", hidden).GetValue(dialog), Button).PerformClick()
+                    Else
+                        If file_type > 0 Then CType(GetType(FileDialog).GetField("fileTypeComboBox", hidden).GetValue(dialog), ComboBox).SelectedIndex = file_type - 1
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", hidden).GetValue(dialog), ComboBox).Text = file_answer
+                        CType(GetType(FileDialog).GetField("openSaveButton", hidden).GetValue(dialog), Button).PerformClick()
+                    End If
+                    Exit For
+                End If
+            End If
             If f.GetType().Name.Contains("MessageBox") Then
                 messages.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = answer
