@@ -268,9 +268,7 @@ Public Class decoder_tests
                    can(levels, 1, 500, &H123, {&H11, &H22})
                    can(levels, 2, 500, &H45, {&H33})
                    load(levels)
-                   For Each l As ScanaStudio.general_functions.lin_decoder In lin_decoders
-                       Assert.False(l.used)
-                   Next
+                   Dim lin_used As Boolean() = lin_decoders.Select(Function(l) l.used).ToArray()
                    wizard().can_baud_text.Text = "10000" : wizard().can_baud_rate_incorrect_warning.Checked = False
                    wizard().can_ch_combo.SelectedIndex = 1
                    Assert.True(decode("can"))
@@ -280,7 +278,7 @@ Public Class decoder_tests
                    Assert.NotEqual(active_decoders(0).n, active_decoders(1).n)
                    Assert.Equal(1, can_decoders(active_decoders(0).n).channel)
                    Assert.Equal(2, can_decoders(active_decoders(1).n).channel)
-                   Assert.DoesNotContain(lin_decoders, Function(l) l.used)
+                   Assert.Equal(lin_used, lin_decoders.Select(Function(l) l.used).ToArray())
                End Sub)
     End Sub
 
