@@ -335,7 +335,7 @@ Partial Public Class Form1
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
         ' Dir returns an empty string when the file is missing in the application folder.
         If Dir(AppDomain.CurrentDomain.BaseDirectory & "last_capture.sst") <> "" Then
-            load_compare_data(AppDomain.CurrentDomain.BaseDirectory & "last_capture.sst")
+            load_comr_data(AppDomain.CurrentDomain.BaseDirectory & "last_capture.sst")
         Else
             MsgBox("There is no any previous sampled data stored. Capture some data first.", MsgBoxStyle.OkOnly, "SCANALOGIC 2")
         End If

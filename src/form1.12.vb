@@ -80,6 +80,7 @@ Partial Public Class Form1
 
         For j = 0 To n_samples_v2
             strs = ""
+            tempints = sample_compare(0, j) ' a V1 file's samples, read into the first row
 
             Do
                 temp = tempints Mod 2
@@ -370,6 +371,8 @@ Partial Public Class Form1
         For i = 0 To n
             fft_plot(ch, i) = 0
         Next i
+        ' The reordering and the stages below need a power of two: the largest one of the samples.
+        n = 2 ^ Int(System.Math.Log(n) / System.Math.Log(2))
 
         If 1 = 1 Then
             log("Starting FFT for channel " + (ch + 1).ToString + ".", True)
@@ -492,20 +495,19 @@ Partial Public Class Form1
 
 
         For i = 0 To n_samples_v2
-            ' Scale so the peak fills the picture height less the legend band. With a height of
-            ' 600 px, the peak maps to 500 and half the peak maps to 250.
-            dft(ch, i) = CInt((fft_plot(ch, i) / CDbl(samples_max_mag)) * (form_main.PictureBox1.Height - LEGEND_OFFSET_PX))
+            ' Scale so the peak fills a channel's height, as the background FFT does.
+            dft(ch, i) = CInt((fft_plot(ch, i) / CDbl(samples_max_mag)) * channel_height)
         Next i
 
-        ' Width of one frequency bin in Hz is 1 / (period in seconds * point count). A period of
-        ' 0.001 ms with 1000 points gives 1000 Hz per bin.
-        fft_step = 1 / ((sample_period_ms / 1000) * n_samples_v2)
+        ' Width of one frequency bin in kHz is 1 / (period in ms * point count). A period of
+        ' 0.001 ms with 1024 points gives about 0.977 kHz per bin.
+        fft_step = 1 / (sample_period_ms * n)
         show_fft = True
         drawing_changed = True
 
         tsprogress.Value = tsprogress.Maximum
         log("Frequency analysis using FFT complete!", True)
-        fft_state(0) = 2
+        fft_state(ch) = 2
         Select Case ch
             Case 0
                 fftch1.CheckOnClick = True

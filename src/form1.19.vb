@@ -77,7 +77,8 @@ Partial Public Class Form1
         Dim pi As Double
         Dim n_samples As Integer
         pi = 3.14159265
-        n_samples = n_samples_v2
+        ' The reordering and the stages below need a power of two: the largest one of the samples.
+        n_samples = 2 ^ Int(Math.Log(n_samples_v2) / Math.Log(2))
         Dim i As Integer
 
         For ch = 0 To n_channels - 1
@@ -86,7 +87,7 @@ Partial Public Class Form1
             If cb_fft_ch(ch).Checked = True And fft_need_rebuild(ch) = True Then
 
                 'Clear FFT
-                For i = 0 To n_samples
+                For i = 0 To n_samples_v2
                     fft_plot(ch, i) = 0
                 Next
                 fft_need_rebuild(ch) = False
@@ -225,7 +226,7 @@ fail1:
         update_fft_size()
         ' The bin spacing is 1/(T·N) with T in ms, so the result is in kHz. A 0.001 ms period over
         ' 1,000,000 samples gives 0.001 kHz, which is 1 Hz per bin.
-        fft_step = 1 / (sample_period_ms * n_samples_v2)
+        fft_step = 1 / (sample_period_ms * n_samples)
     End Sub
 
     Private Sub bg_fft_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bg_fft.ProgressChanged
