@@ -61,7 +61,7 @@ Public Class device_tests
                    Assert.False(form.timer_auto_connect.Enabled)
                    Assert.Equal("1300000000", device().serial_n.Text)
                    Assert.Contains("1.2", device().Label_device_fwv.Text)
-                   Assert.True(device().after_trigger_delay.Visible)
+                   Assert.True(device().after_trigger_delay.Enabled)
                End Sub)
     End Sub
 
