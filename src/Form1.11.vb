@@ -160,8 +160,8 @@ Partial Public Class Form1
     End Function
 
     Public Sub change_start_sample_legacy(ByVal delta_start_sample As Integer)
-
-        gl_translate(glc_samples_to_gloffset(delta_start_sample))
+        ' A positive translation moves the samples right, which lowers the start sample.
+        gl_translate(-glc_samples_to_gloffset(delta_start_sample))
     End Sub
 
     Public Sub timer_handle()

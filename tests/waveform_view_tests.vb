@@ -1,4 +1,6 @@
 ' The waveform view following the mouse: readout, panning, markers, time measures, block edits.
+Imports ScanaStudio.general_functions
+
 Public Class waveform_view_tests
     Private Shared Function square() As ScanaStudio.Form1
         ui.open(ui.write_scl("view.scl", 0.001, Function(ch, k) (k \ 100) Mod 2))
@@ -136,6 +138,84 @@ Public Class waveform_view_tests
                    Assert.Equal(30, form.compare_skew_start)
                    Assert.Equal(start, form.start_sample())
                    Assert.Equal(form.glc_pixel_to_gloffset(30), form.comp_offset, 5)
+               End Sub)
+    End Sub
+    <Fact>
+    Public Sub a_measured_block_is_copied_pasted_exported_and_described()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   form.marker_count = 2
+                   form.markers(0) = 100 : form.markers_names(0) = "M0"
+                   form.markers(1) = 300 : form.markers_names(1) = "M1"
+                   form.dt_count = 1
+                   form.dt1(0) = 0 : form.dt2(0) = 1 : form.dt_level(0) = 0
+                   ui.mouse("MouseMove", ui.x_of(200), ui.y_of(0))
+                   Assert.Equal(0, form.hl_delta_t)
+                   ' the measure's information on the clipboard: 200 samples of a 200-sample period
+                   form.CopyTimeMeasureInfoToolStripMenuItem.PerformClick()
+                   Assert.StartsWith("M0-M1: T=200.000 us   F=5.0000 KHz   Duty Cycle=5", Clipboard.GetText())
+                   ' copy the block, paste it on CH3 at sample 1000
+                   form.CopyBockToClipboardToolStripMenuItem.PerformClick()
+                   form.PasteBlockFromClipboardToolStripMenuItem.PerformClick()
+                   ui.mouse("MouseMove", ui.x_of(1000), ui.y_of(2))
+                   ui.mouse("MouseClick", ui.x_of(1000), ui.y_of(2), MouseButtons.Left)
+                   Dim at As Integer = form.start_sample() + form.glc_pixels_to_samples(ui.x_of(1000))
+                   For k As Integer = 0 To 199
+                       Assert.Equal(plot(0, 100 + k), plot(2, at + k))
+                   Next
+                   ' a whole channel: CH1 onto CH4
+                   ui.mouse("MouseMove", ui.x_of(50), ui.y_of(0))
+                   form.CopyEntireChannelToClipboardToolStripMenuItem.PerformClick()
+                   ui.mouse("MouseMove", ui.x_of(50), ui.y_of(3))
+                   form.PasteEntireChannelFromClipboardToolStripMenuItem.PerformClick()
+                   Assert.Equal(plot(0, 5000), plot(3, 5000))
+                   Assert.Equal(plot(0, 5100), plot(3, 5100))
+                   ' AVR GCC source for the block
+                   ui.mouse("MouseMove", ui.x_of(200), ui.y_of(0))
+                   Dim source As String = ui.temp_file("block.c")
+                   If IO.File.Exists(source) Then IO.File.Delete(source)
+                   ui.file_answer = source
+                   form.AVRGCCSourceToolStripMenuItem.PerformClick()
+                   Assert.Contains("AVR GCC source code for time block on CH1", IO.File.ReadAllText(source))
+                   ' renaming a channel by clicking its legend
+                   ui.mouse("MouseMove", 40, ui.y_of(1))
+                   ui.mouse("MouseDown", 40, ui.y_of(1), MouseButtons.Left)
+                   ui.mouse("MouseUp", 40, ui.y_of(1), MouseButtons.Left)
+                   Dim view As ScanaStudio.form_main = ScanaStudio.My.MyProject.Forms.form_main
+                   view.GetType().GetMethod("PictureBox1_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {view.PictureBox1, EventArgs.Empty})
+                   Assert.True(view.txt_renanme_legend.Visible)
+                   view.txt_renanme_legend.Text = "Data"
+                   Assert.Equal("Data", form.setting_legend(1))
+                   view.txt_renanme_legend.Hide()
+                   form.setting_legend(1) = "CH2"
+                   form.dt_count = 0
+                   form.marker_count = 0
+               End Sub)
+    End Sub
+    <Fact>
+    Public Sub zoom_buttons_fit_and_page_keys_move_the_view()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   Dim key = Sub(k As Keys)
+                                 form.GetType().GetMethod("Form1_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, New KeyEventArgs(k)})
+                                 form.GetType().GetMethod("Form1_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, New KeyEventArgs(k)})
+                             End Sub
+                   Dim wide As Integer = form.samples_per_screen()
+                   form.ToolStripButton11.PerformClick()
+                   For t As Integer = 0 To 40
+                       form.timer_handle()
+                   Next
+                   Assert.True(form.samples_per_screen() < wide / 1.5, form.samples_per_screen() & " of " & wide)
+                   Dim start As Integer = form.start_sample()
+                   key(Keys.PageDown)
+                   Assert.InRange(form.start_sample() - start, form.samples_per_screen() - 2, form.samples_per_screen() + 2)
+                   key(Keys.PageUp)
+                   Assert.InRange(form.start_sample(), Math.Max(start, 0) - 2, Math.Max(start, 0) + 2) ' not before the first sample
+                   form.ToolStripButton1.PerformClick()
+                   For t As Integer = 0 To 40
+                       form.timer_handle()
+                   Next
+                   Assert.InRange(form.samples_per_screen(), 9000, 11500)
                End Sub)
     End Sub
 End Class
