@@ -143,4 +143,55 @@ Public Class device_tests
                    device().data_direction_combo.SelectedIndex = 0
                End Sub)
     End Sub
+    <Fact>
+    Public Sub auto_refresh_repeats_captures_at_its_delay()
+        ui.run(Sub()
+                   Dim high = Function(channel As Integer) ui.write_csv("high" & channel & ".csv", 100, Function(ch, k) If(ch = channel, 1, 0))
+                   Dim form As ScanaStudio.Form1 = plug(high(0))
+                   device().combo_refresh_delay.SelectedIndex = 0
+                   device().activate_autorefresh.Checked = True
+                   Try
+                       capture(high(0), 4, 0, 3, 0)
+                       Assert.Equal(1, ScanaStudio.general_functions.plot(0, 100))
+                       ' the input changes: the next automatic capture shows it
+                       Environment.SetEnvironmentVariable("SCANALOGIC2_INPUT", high(1))
+                       ui.pump(20000, Function() ScanaStudio.general_functions.plot(1, 100) = 1 And Not form.BackgroundWorker1.IsBusy)
+                       Assert.Equal(0, ScanaStudio.general_functions.plot(0, 100))
+                       Assert.Equal(1, ScanaStudio.general_functions.plot(1, 100))
+                   Finally
+                       device().activate_autorefresh.Checked = False
+                       form.AbortCaptureToolStripMenuItem.PerformClick()
+                       ui.pump(5000, Function() Not form.BackgroundWorker1.IsBusy And Not form.current_device_busy)
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub all_outputs_mode_drives_the_four_channels_until_stop()
+        ui.run(Sub()
+                   Dim output As String = ui.temp_file("all.csv")
+                   If File.Exists(output) Then File.Delete(output)
+                   Environment.SetEnvironmentVariable("SCANALOGIC2_OUTPUT", output)
+                   Dim form As ScanaStudio.Form1 = plug(edge_input(1, 5000))
+                   device().sampling_depth.SelectedIndex = 0
+                   For k As Integer = 0 To 9919
+                       For ch As Integer = 0 To 3
+                           ScanaStudio.general_functions.plot(ch, k) = (k \ (10 * (ch + 1))) Mod 2
+                       Next
+                   Next
+                   ScanaStudio.general_functions.rebuild_brute_samples()
+                   form.playback_data_sent = False
+                   device().data_direction_combo.SelectedIndex = 1
+                   form.StartCaptureToolStripMenuItem.PerformClick()
+                   ui.pump(10000, Function() File.Exists(output))
+                   Environment.SetEnvironmentVariable("SCANALOGIC2_OUTPUT", Nothing)
+                   Dim rows As String() = File.ReadAllLines(output)
+                   Assert.Equal("""0.025"",""0"",""1"",""0"",""0""", rows(26))
+                   Assert.Contains("Generator", form.device_status_label.Text)
+                   form.ToolStripButton8.PerformClick()
+                   ui.pump(1000)
+                   Assert.False(form.gen_mode)
+                   device().data_direction_combo.SelectedIndex = 0
+               End Sub)
+    End Sub
 End Class
