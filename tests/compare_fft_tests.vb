@@ -113,4 +113,24 @@ Public Class compare_fft_tests
                    form.ts_fft.Checked = False
                End Sub)
     End Sub
+    <Fact>
+    Public Sub closing_the_wait_window_aborts_a_long_fft()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = ui.main()
+                   ui.open(ui.write_scl("long.scl", 0.001, square(100), 261888))
+                   form.ts_fft.Checked = True
+                   For ch As Integer = 0 To 3
+                       form.cb_fft_ch(ch).Checked = True
+                   Next
+                   form.fft_set_all_channels_need_rebuild()
+                   ScanaStudio.My.MyProject.Forms.form_start_fft.but_ok.PerformClick()
+                   ui.pump(300)
+                   Assert.True(form.bg_fft.IsBusy)
+                   ScanaStudio.My.MyProject.Forms.form_wait.Close()
+                   ui.pump(5000, Function() Not form.bg_fft.IsBusy)
+                   Assert.False(form.bg_fft.IsBusy)
+                   Assert.False(form.ts_fft.Checked)
+                   Assert.True(form.fft_need_rebuild(3))
+               End Sub)
+    End Sub
 End Class
