@@ -63,10 +63,11 @@ Partial Public Class Form_sl2_gen
                         End While
                     Next
                     ' The line stays at its last level.
-                    While k <= gen_form_sampling_depth And row = bit_count And bit_count > 0
-                        merge_data(signal.channel, k, bit_table(bit_count - 1, 0))
-                        k += 1
-                    End While
+                    If row = bit_count And bit_count > 0 Then
+                        For k = k To gen_form_sampling_depth
+                            merge_data(signal.channel, k, bit_table(bit_count - 1, 0))
+                        Next
+                    End If
             End Select
         Next
     End Sub

@@ -157,8 +157,9 @@ Partial Public Class Form1
             If quick_time_step = 2 Then dt_level(dt_count - 1) = mouse_cur_channel
             drawing_changed = True
         ElseIf moving_dt < 999 Then
-            markers(dt1(moving_dt)) += sample - (start_sample() + glc_pixels_to_samples(last_x))
-            markers(dt2(moving_dt)) += sample - (start_sample() + glc_pixels_to_samples(last_x))
+            distance = glc_pixels_to_samples(e.X) - glc_pixels_to_samples(last_x)
+            markers(dt1(moving_dt)) += distance
+            markers(dt2(moving_dt)) += distance
             dt_level(moving_dt) = mouse_cur_channel
             drawing_changed = True
         ElseIf mouse_d And ts_skew_compare.Checked Then

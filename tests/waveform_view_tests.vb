@@ -78,13 +78,22 @@ Public Class waveform_view_tests
                    ui.mouse("MouseMove", ui.x_of(50), ui.y_of(3))
                    Assert.Equal(0, form.hl_delta_t)
                    Assert.Same(form.time_measure_menu, ScanaStudio.My.MyProject.Forms.form_main.PictureBox1.ContextMenuStrip)
+                   ' moved 100 samples later and onto CH3, then dropped
+                   Dim first As Integer = form.markers(0)
+                   form.MoveTimeMeasureToolStripMenuItem.PerformClick()
+                   ui.mouse("MouseMove", ui.x_of(150), ui.y_of(2))
+                   ui.mouse("MouseClick", ui.x_of(150), ui.y_of(2), MouseButtons.Left)
+                   Assert.InRange(form.markers(0) - first, 95, 105)
+                   Assert.Equal(2, form.dt_level(0))
+                   Assert.Equal(999, form.moving_dt)
+                   ui.mouse("MouseMove", ui.x_of(form.markers(0) + 30), ui.y_of(2))
                    form.MakeBlockHIGHToolStripMenuItem.PerformClick()
                    For k As Integer = form.markers(0) To form.markers(1) - 1
-                       Assert.Equal(1, ScanaStudio.general_functions.plot(3, k))
+                       Assert.Equal(1, ScanaStudio.general_functions.plot(2, k))
                    Next
                    ' A marker that a measure uses is not deleted.
                    ui.messages.Clear()
-                   ui.mouse("MouseMove", ui.x_of(form.markers(1)), ui.y_of(3))
+                   ui.mouse("MouseMove", ui.x_of(form.markers(1)), ui.y_of(2))
                    form.DeleteMarkerToolStripMenuItem.PerformClick()
                    Assert.Equal(2, form.marker_count)
                    Assert.Contains(ui.messages, Function(m) m.Contains("Cannot delete marker"))
