@@ -344,6 +344,12 @@ Public Class decoder_tests
                    Dim report As String = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "dec_report.htm")
                    Assert.Contains("<h2>UART on CH1</h2>", report)
                    Assert.Contains("0x6F", report)
+                   ' "Always display" shows the report window after a decode
+                   ui.main().AlwaysDisplaToolStripMenuItem.Checked = True
+                   ui.main().refresh_decoders()
+                   Assert.True(ScanaStudio.My.MyProject.Forms.Form_report.Visible)
+                   ScanaStudio.My.MyProject.Forms.Form_report.Hide()
+                   ui.main().AlwaysDisplaToolStripMenuItem.Checked = False
                    ' a new entry over an old one shows no stale character
                    clear_previous_dec_text(0)
                    Assert.Equal("", active_decoders(0).std_bytes(1).dec_text(0).asci_chr_equiv)

@@ -180,4 +180,27 @@ Public Class workspace_tests
                    ui.answer = DialogResult.OK
                End Sub)
     End Sub
+    <Fact>
+    Public Sub the_view_menu_sets_profiles_grids_hidden_channels_and_the_comments_tab()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = ui.main()
+                   ui.open(ui.write_scl("view.scl", 0.001, Function(ch, k) (k \ 100) Mod 2))
+                   form.PrinterFriendlyColoursToolStripMenuItem.PerformClick()
+                   Assert.Equal(1, form.current_profile)
+                   form.timer_handle()
+                   form.StandardColoursToolStripMenuItem.PerformClick()
+                   Assert.Equal(0, form.current_profile)
+                   form.ToolStripButton9.Checked = Not form.ToolStripButton9.Checked
+                   Assert.Equal(form.ToolStripButton9.Checked, form.ShowVerticalGridToolStripMenuItem.Checked)
+                   form.ToolStripButton9.Checked = Not form.ToolStripButton9.Checked
+                   form.ch_sel_2.Checked = True
+                   form.calculate_channels_y_positions()
+                   Assert.True(form.line_base(1) > ScanaStudio.My.MyProject.Forms.form_main.PictureBox1.Height)
+                   form.ch_sel_2.Checked = False
+                   form.calculate_channels_y_positions()
+                   form.ts_user_com.PerformClick()
+                   Assert.Same(ScanaStudio.My.MyProject.Forms.form_main.tab_user_comments, ScanaStudio.My.MyProject.Forms.form_main.main_tabs.SelectedTab)
+                   ScanaStudio.My.MyProject.Forms.form_main.main_tabs.SelectedIndex = 0
+               End Sub)
+    End Sub
 End Class
