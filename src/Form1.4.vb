@@ -158,7 +158,6 @@ Partial Public Class Form1
         Dim A As String
         Dim i As Integer
         Me.BringToFront()
-        main_dock.visible = False
         config_path = Application.StartupPath & "\config.cfg" 'sets config path
         ' Falls back to the shipped defaults when no user config exists yet.
         If System.IO.File.Exists(config_path) Then

@@ -679,7 +679,6 @@ Partial Class Form_sl2_gen
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.serial_data_text.AutoCompleteCustomSource.AddRange(New String() {"BAUD=", "USTOP=", "UCHR=", "U0x", "B0x"})
-        Me.serial_data_text.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.Append
         Me.serial_data_text.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
         Me.serial_data_text.BackColor = System.Drawing.Color.White
         Me.serial_data_text.Font = New System.Drawing.Font("Courier New", 8.25!)

@@ -166,6 +166,7 @@ Partial Public Class Form_sl2_gen
     End Sub
 
     Private Sub Form_sl2_gen_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        If form_loaded Then Exit Sub ' Mono raises Load again each time the form is docked
         child_dock.SplitterWidth = 1
         child_dock.IsSplitterFixed = True
         child_dock.Dock = DockStyle.Fill
@@ -240,6 +241,13 @@ Partial Public Class Form_sl2_gen
       
         ' Keeps the title panel at the label height after any resize.
         child_dock.SplitterDistance = label_top.Top + label_top.Height
+        ' Mono lays out no hidden control, and anchors it again at the size it kept when the form
+        ' is docked or undocked: the groups, hidden in turn, follow the panel's width here.
+        If form_loaded Then
+            For Each group As GroupBox In {group_pwm, group_fm, group_serial, group_simple}
+                group.Width = child_dock.Panel2.Width - 2 * group.Left
+            Next
+        End If
 
     End Sub
 

@@ -75,13 +75,14 @@ Module ika_docking
             End If
 
             'Undock current form
-            current_docked_form.Hide()
             current_docked_form.Parent = Nothing
             current_docked_form.TopLevel = True
+            current_docked_form.Hide()
         End If
 
         Form1.main_dock.Panel1Collapsed = False 'Show the docking
         Form1.main_dock.Panel1MinSize = target_form.MinimumSize.Width 'Maintain the splitter to the minimum size of the form
+        Form1.main_dock.SplitterDistance = Math.Max(Form1.main_dock.SplitterDistance, target_form.MinimumSize.Width) ' Mono's Panel1MinSize leaves the splitter where it is
 
         target_form.ShowInTaskbar = False
         target_form.FormBorderStyle = FormBorderStyle.None
@@ -116,10 +117,10 @@ Module ika_docking
     End Sub
 
     Sub close_docked_form(ByRef target_form As Form)
-        target_form.Hide()
         target_form.Parent = Nothing
         target_form.TopLevel = True
         target_form.FormBorderStyle = FormBorderStyle.SizableToolWindow
+        target_form.Hide()
         Form1.main_dock.Panel1Collapsed = True
 
         current_docked_form = Nothing

@@ -399,8 +399,8 @@ Public Class decoder_tests
     <Fact>
     Public Sub the_wizard_opens_fresh_each_time()
         ui.run(Sub()
-                   ScanaStudio.general_functions.dec_to_edit = -1
-                   wizard().Show()
+                   ui.open_panel(ui.main().tsbutton_show_decoder_main, ScanaStudio.My.MyProject.Forms.form_dec_main)
+                   ScanaStudio.My.MyProject.Forms.form_dec_main.but_add_dec.PerformClick()
                    wizard().tree_dec.SelectedNode = wizard().tree_dec.Nodes.Item("lin")
                    wizard().but_next.PerformClick()
                    Assert.Equal(1, wizard().add_dec_selected_step)
@@ -408,7 +408,7 @@ Public Class decoder_tests
                    wizard().Close()
                    wizard().tree_dec.SelectedNode = Nothing
                    ScanaStudio.general_functions.last_chosed_protocol = ""
-                   wizard().Show()
+                   ScanaStudio.My.MyProject.Forms.form_dec_main.but_add_dec.PerformClick()
                    Assert.Equal(0, wizard().add_dec_selected_step)
                    Assert.Equal("9600", wizard().text_baud.Text)
                    wizard().but_next.PerformClick()

@@ -16,6 +16,7 @@ Public Class device_tests
     ' Sets the capture up as the device panel does, starts it and waits for the workers.
     Private Shared Sub capture(ByVal input As String, ByVal rate As Integer, ByVal depth As Integer, ByVal trigger As Integer, ByVal channel As Integer, Optional ByVal mode As Integer = 0)
         Dim form As ScanaStudio.Form1 = plug(input)
+        ui.open_panel(form.ts_config, device())
         device().sampling_rate_combo.SelectedIndex = rate
         device().sampling_depth.SelectedIndex = depth
         device().trigger_type.SelectedIndex = trigger
@@ -57,6 +58,7 @@ Public Class device_tests
     Public Sub a_plugged_device_shows_its_information()
         ui.run(Sub()
                    Dim form As ScanaStudio.Form1 = plug(edge_input(1, 5000))
+                   ui.open_panel(form.SamplingOptionsToolStripMenuItem, device())
                    Assert.True(form.device_online)
                    Assert.False(form.timer_auto_connect.Enabled)
                    Assert.Equal("1300000000", device().serial_n.Text)

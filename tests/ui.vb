@@ -159,6 +159,15 @@ Public Module ui
         Return file
     End Function
 
+    ' Opens a docked panel through the toolbar button or menu item a user clicks (closing it
+    ' first if it is open) and checks that it shows in the dock.
+    Public Sub open_panel(ByVal item As ToolStripItem, ByVal panel As Form)
+        Dim dock As SplitterPanel = main().main_dock.Panel1
+        If panel.Visible AndAlso panel.Parent Is dock Then item.PerformClick()
+        item.PerformClick()
+        Assert.True(panel.Visible AndAlso panel.Parent Is dock AndAlso Not main().main_dock.Panel1Collapsed, panel.Name & " is not shown in the dock")
+    End Sub
+
     ' Opens a file as a drop on the view does.
     Public Sub open(ByVal file As String)
         ScanaStudio.My.MyProject.Forms.Form1.drag_path = file

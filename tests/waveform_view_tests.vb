@@ -224,7 +224,9 @@ Public Class waveform_view_tests
                    For t As Integer = 0 To 40
                        form.timer_handle()
                    Next
-                   Assert.InRange(form.samples_per_screen(), 9000, 11500)
+                   ' the capture fills the view between the legend and the right margin
+                   Dim width As Integer = ScanaStudio.My.MyProject.Forms.form_main.PictureBox1.Width
+                   Assert.InRange(form.samples_per_screen(), 9920 * width \ (width - 130) - 100, 9920 * width \ (width - 130) + 100)
                End Sub)
     End Sub
 End Class

@@ -157,7 +157,7 @@ Public Class workspace_tests
                    Assert.Equal("Hint", form.hint_box.Text)
                    form.AssociateSCLFilesWithSCANALOGIC2ToolStripMenuItem.PerformClick()
                    Assert.Equal("SST", Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(".sst").GetValue(""))
-                   form.ShowScanalogic2ProbesLegendToolStripMenuItem.PerformClick()
+                   ui.open_panel(form.ShowScanalogic2ProbesLegendToolStripMenuItem, ScanaStudio.My.MyProject.Forms.form_scanalogic2)
                    Assert.Equal(2, ScanaStudio.My.MyProject.Forms.form_scanalogic2.TabControl3.SelectedIndex)
                End Sub)
     End Sub
