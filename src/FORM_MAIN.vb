@@ -86,6 +86,12 @@ Public Class form_main
     Private Sub PictureBox1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseLeave
         Form1.mouse_over = False
         Form1.mouse_in_legend_region = False
+        Form1.marker_hl = False ' no marker is under the cursor outside the view
+        redraw_frontbuffer = True
+    End Sub
+
+    Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles PictureBox1.Paint
+        ' X11 keeps no pixels under a closed menu or dialog: the GL frame is drawn again.
         redraw_frontbuffer = True
     End Sub
 

@@ -214,6 +214,7 @@ Partial Public Class Form1
 
                 If (dynamic_zoom.next_zoom_level(fractionnal_selected_sample, zoom1, zoom2) = True) Then
                     zoom_in_progress = False
+                    redraw_frontbuffer = True ' the frames of the zoom had no text
                 End If
             End If
 
@@ -601,7 +602,7 @@ Partial Public Class Form1
             Dim zz As String
             ' Line breaks are replaced so the multi-line text stays on one line of the line-based
             ' format.
-            zz = Replace(Form_sl2_gen.serial_data_text.Text, vbCrLf, "#newline#")
+            zz = Replace(Replace(Form_sl2_gen.serial_data_text.Text, vbCrLf, vbLf), vbLf, "#newline#")
             objwriter.WriteLine(zz)
 
             objwriter.WriteLine(virtual_datum.ToString)

@@ -91,10 +91,10 @@ Partial Public Class Form1
         'add time selection
         Dim offset_x As Single
         offset_x = 4 * glg_scale(True)
+        If marker_hl = True And moving_marker > 998 Then Exit Sub
         ' A time selection is placed in steps; step 1 is its first marker, as the hint below says.
         quick_time_step = 1
         changes_occured = True
-        If marker_hl = True And moving_marker > 998 Then Exit Sub
         log("Hint: Move the first marker on the waveform, and left click to fix its position", False)
 
         marker_x = mouse_x / offset_x

@@ -246,7 +246,7 @@ after_error_handling:
             Next i_sample
             outputFile.Close()
         End Using
-        MsgBox(((end_sample - start_sample).ToString) & " samples exported successfully", , "SCANALOGIC 2")
+        MsgBox(((end_sample - start_sample + 1).ToString) & " samples exported successfully", , "SCANALOGIC 2")
     End Sub
     Public Sub source_export(ByVal start_sample As Integer, ByVal end_sample As Integer, ByVal type As Integer, ByVal ch As Integer)
         'Safety check
@@ -466,8 +466,8 @@ after_error_handling:
     End Sub
 
     Private Sub ExportWaveformsAsCvsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportWaveformsAsCvsToolStripMenuItem.Click
-        ' This exports the whole capture, from sample 0 to n_samples_v2 inclusive.
-        csv_export(0, n_samples_v2)
+        ' This exports the whole capture, from sample 0 to n_samples_v2 - 1 inclusive.
+        csv_export(0, n_samples_v2 - 1)
 
     End Sub
 

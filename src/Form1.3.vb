@@ -194,6 +194,8 @@ Partial Public Class Form1
                 SaveDataStreamToolStripMenuItem_Click(sender, e)
             ElseIf rep = MsgBoxResult.Cancel Then
                 e.Cancel = True
+                closing_app = False ' the program stays open, so a later save must not close it
+                timer_stay_alive.Enabled = True
             End If
         End If
 

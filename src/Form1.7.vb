@@ -530,17 +530,17 @@ Partial Public Class Form1
         Dim ms As Integer
         Dim us As Integer
         Dim tmp As Double
-        ' Comparisons are strict, so an exact 1000 or 1 is not carried into the higher field. Run
-        ' time grows with t, and the last loop runs about 1000 times per unit.
-        While t > 1000
+        ' A whole unit carries into the higher field, and the microseconds are rounded. Run time
+        ' grows with t, and the last loop runs about 1000 times per unit.
+        While t >= 1000
             t -= 1000
             ms += 1
         End While
-        While t > 1
+        While t >= 1
             t -= 1
             s += 1
         End While
-        While t > 0
+        While t > 0.0005
             t -= 0.001
             us += 1
         End While

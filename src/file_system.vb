@@ -572,7 +572,6 @@ Module file_system
 
             Form1.reorganise_active_enc_list()
             form_wait.busy_start(Nothing, "Loading previous workspace..." & vbCrLf & "Refreshing decoder", 80)
-            Form1.update_title()
             Form1.disable_compare_wavefrom()
 
             Form1.reinit_gl()
@@ -594,6 +593,7 @@ Module file_system
             Else
                 Form1.loaded_file_name = otmp
             End If
+            Form1.update_title()
             If form_main.main_user_comments.Text <> "~ User comments ~" & vbCrLf & "~~~~~~~~~~~~~~~~~" & vbCrLf & "User can type here any comments relative to the waveform." & vbCrLf & "Those comments are preserved and saved in the .SST (ScanaStudio Workspace) file along with the waveform, decoders, and all other configurations." Then Form1.user_comment_blink_timer.Enabled = True
             If form_main.main_tabs.SelectedIndex <> 0 Then form_main.main_tabs.SelectedIndex = 0
             Form1.gls_start_sample(Form1.last_view_mid_sample - CInt(Form1.samples_per_screen() / 1))
@@ -878,7 +878,7 @@ MSS:
                             swWorkspace.WriteLine(gen_signals(i).pwm.wave_form_index.ToString)
                         Case gen_sig_type.serial
 
-                            tmp_serial_gen = Replace(gen_signals(i).serial.data_script, vbCrLf, "#newline#")
+                            tmp_serial_gen = Replace(Replace(gen_signals(i).serial.data_script, vbCrLf, vbLf), vbLf, "#newline#")
                             swWorkspace.WriteLine(tmp_serial_gen)
 
                     End Select
@@ -887,7 +887,7 @@ MSS:
 
             swWorkspace.WriteLine("[section main_user_comments]")
             Dim tmp2 As String
-            tmp2 = Replace(form_main.main_user_comments.Text, vbCrLf, "#newline#")
+            tmp2 = Replace(Replace(form_main.main_user_comments.Text, vbCrLf, vbLf), vbLf, "#newline#") ' Enter types a bare LF under Mono
             swWorkspace.WriteLine(tmp2)
 
             swWorkspace.WriteLine("[section chart_position]")

@@ -70,7 +70,8 @@ Namespace ika_hid
                         output_channel = data(1)
                         If outputs(output_channel) Is Nothing Then outputs(output_channel) = New List(Of Byte)
                         outputs(output_channel).Clear()
-                    Case 7 ' 124 bytes of the output channel
+                    Case 7 ' 124 bytes of the output channel, once an upload began
+                        If outputs(output_channel) Is Nothing Then Exit Select
                         For i As Integer = 4 To 127
                             outputs(output_channel).Add(data(i))
                         Next

@@ -169,6 +169,30 @@ Public Class device_tests
     End Sub
 
     <Fact>
+    Public Sub exit_with_the_device_plugged_in_asks_to_save_and_cancel_keeps_the_program_open()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = plug(edge_input(1, 5000))
+                   form.avr_hid = New ika_hid.avr() ' a device that was never sent outputs
+                   ui.open(ui.write_scl("exit.scl", 0.001, Function(ch, k) 0))
+                   form.changes_occured = True
+                   ui.messages.Clear()
+                   ui.answer = DialogResult.Cancel
+                   form.Close()
+                   ui.answer = DialogResult.OK
+                   Assert.Contains(ui.messages, Function(m) m.Contains("Save changes before closing?"))
+                   Assert.True(form.Visible)
+                   Assert.True(form.timer_stay_alive.Enabled)
+                   ' a save after the cancelled exit does not close the program
+                   Assert.False(form.closing_app)
+                   ui.file_answer = ui.temp_file("after_exit.sst")
+                   If File.Exists(ui.file_answer) Then File.Delete(ui.file_answer)
+                   form.new_work_space = True
+                   form.SaveDataStreamToolStripMenuItem.PerformClick()
+                   Assert.True(form.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub all_outputs_mode_drives_the_four_channels_until_stop()
         ui.run(Sub()
                    Dim output As String = ui.temp_file("all.csv")

@@ -19,6 +19,10 @@ Public Class waveform_view_tests
                    Assert.Equal(2, form.mouse_cur_channel)
                    Assert.InRange(form.current_sample, 140, 160)
                    Assert.StartsWith(" Cursor = ", form.tslabel3.Text)
+                   ' seconds : milliseconds : microseconds, a whole unit carried
+                   Assert.Equal("000 : 005 : 000 us", form.get_formated_time2(5))
+                   Assert.Equal("001 : 000 : 300 us", form.get_formated_time2(1000.3))
+                   Assert.Equal("000 : 000 : 300 us", form.get_formated_time2(300 * 0.001))
                    Assert.False(form.mouse_in_legend_region)
                    ui.mouse("MouseMove", 40, ui.y_of(1))
                    Assert.True(form.mouse_in_legend_region)
@@ -59,6 +63,36 @@ Public Class waveform_view_tests
                    Assert.Same(form.marker_menu, ScanaStudio.My.MyProject.Forms.form_main.PictureBox1.ContextMenuStrip)
                    form.DeleteMarkerToolStripMenuItem.PerformClick()
                    Assert.Equal(0, form.marker_count)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub the_toolbar_adds_a_marker_and_a_measure_after_the_mouse_left_a_marker()
+        ui.run(Sub()
+                   Dim form As ScanaStudio.Form1 = square()
+                   form.marker_count = 0
+                   form.dt_count = 0
+                   Dim place = Sub(sample As Integer)
+                                   ui.mouse("MouseMove", ui.x_of(sample), ui.y_of(1))
+                                   ui.mouse("MouseClick", ui.x_of(sample), ui.y_of(1), MouseButtons.Left)
+                                   ui.mouse("MouseMove", ui.x_of(sample) + 1, ui.y_of(1))
+                               End Sub
+                   ui.mouse("MouseMove", ui.x_of(100), ui.y_of(1))
+                   form.ToolStripMenuItem4.PerformClick()
+                   place(100)
+                   Assert.True(form.marker_hl)
+                   ui.mouse("MouseLeave", 0, 0)
+                   form.ts_add_marker.PerformClick()
+                   Assert.Equal(2, form.marker_count)
+                   place(200)
+                   Assert.True(form.marker_hl)
+                   ui.mouse("MouseLeave", 0, 0)
+                   form.ts_add_measure.PerformClick()
+                   place(400)
+                   place(600)
+                   Assert.Equal(1, form.dt_count)
+                   Assert.InRange(form.markers(form.dt1(0)), 398, 402)
+                   Assert.InRange(form.markers(form.dt2(0)), 598, 602)
                End Sub)
     End Sub
 

@@ -28,7 +28,7 @@ Public Class workspace_tests
                    form.dt_count = 1
                    form.dt1(0) = 0 : form.dt2(0) = 1 : form.dt_level(0) = 1
                    form.setting_legend(1) = "Clock"
-                   ScanaStudio.My.MyProject.Forms.form_main.main_user_comments.Text = "a note"
+                   ScanaStudio.My.MyProject.Forms.form_main.main_user_comments.Text = "a note" & vbLf & "typed with Enter"
                    Dim file As String = ui.temp_file("saved.SST")
                    If IO.File.Exists(file) Then IO.File.Delete(file)
                    ui.file_answer = file
@@ -47,7 +47,7 @@ Public Class workspace_tests
                    Assert.Equal(1, form.dt_count)
                    Assert.Equal(1, form.dt_level(0))
                    Assert.Equal("Clock", form.setting_legend(1))
-                   Assert.Equal("a note", ScanaStudio.My.MyProject.Forms.form_main.main_user_comments.Text)
+                   Assert.Equal("a note" & vbCrLf & "typed with Enter", ScanaStudio.My.MyProject.Forms.form_main.main_user_comments.Text)
                    Assert.Equal(1, plot(1, 700))
                    Assert.Equal("uart", active_decoders(0).id)
                    Assert.Equal("0x48", active_decoders(0).std_bytes(1).dec_text(0).txt_hex)
@@ -80,10 +80,12 @@ Public Class workspace_tests
                    Dim csv As String = ui.temp_file("export.csv")
                    If IO.File.Exists(csv) Then IO.File.Delete(csv)
                    ui.file_answer = csv
+                   ui.messages.Clear()
                    form.ExportWaveformsAsCvsToolStripMenuItem.PerformClick()
                    Dim lines As String() = IO.File.ReadAllLines(csv)
                    Assert.Equal("""T [ms]"",""CH1"",""CH2"",""CH3"",""CH4""", lines(0))
-                   Assert.Equal(9922, lines.Length)
+                   Assert.Equal(9921, lines.Length)
+                   Assert.Contains(ui.messages, Function(m) m.Contains("9920 samples exported"))
                    Assert.Equal("""0"",""0"",""0"",""0"",""0""", lines(1))
                    Assert.EndsWith("""0"",""0"",""1"",""0""", lines(151))
                    Dim extensions As String() = {"", "emf", "gif", "jpg", "bmp", "png"}
