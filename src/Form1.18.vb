@@ -277,6 +277,19 @@ Partial Public Class Form1
         If fft_state(channel) = 0 Then fft(channel)
     End Sub
 
+    Private Sub fftch4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fftch4.Click
+        Dim channel As Integer = 3
+        If fft_state(channel) = 0 Then fft(channel)
+    End Sub
+
+    Private Sub ShowFFTresults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowFFTresults.Click
+        ' The FFT view shows the spectra that FFT of CHn computed, without its dialog computing
+        ' them again; a second click leaves it.
+        show_fft = Not ts_fft.Checked
+        ts_fft.Checked = show_fft
+        ShowFFTresults.Checked = show_fft
+    End Sub
+
     Private Sub pic_knob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub

@@ -27,7 +27,9 @@ Partial Public Class Form1
         ' fft_need_rebuild must be allocated before this is called.
         For i = 0 To fft_need_rebuild.Length - 1
             fft_need_rebuild(i) = True
+            fft_state(i) = 0 ' FFT of CHn runs again on the new samples
         Next
+        show_fft = False
     End Sub
     Public Sub update_recent_file_menu()
         Dim i As Integer = 0

@@ -668,7 +668,8 @@ MSS:
                         form_wait.busy_end()
                         MsgBox("File has different sampling rate than actual data" & vbCrLf & "The compare file must have the same sampling rate", , "ScanaStudio")
                         sr.Close()
-                        GoTo MSS
+                        File.Delete(path) ' the decompressed copy
+                        Exit Sub
                     End If
 
                     For i = 0 To Form1.n_channels - 1
@@ -686,6 +687,8 @@ MSS:
             End While
             sr.Close()
             Form1.comp_offset = 0.0
+            Form1.compare_skew = 0 ' a new compared file starts unshifted
+            Form1.compare_skew_start = 0
 
             form_wait.busy_start(Nothing, "Loading Compare data..." & vbCrLf & "Parsing logic signals", 50)
             Form1.IntToBin_Compare2()
@@ -695,6 +698,7 @@ MSS:
             Form1.ts_skew_compare.Enabled = True
             Form1.ts_show_compare.Enabled = True
             Form1.ts_show_compare.Checked = True
+            Form1.ShowComparedWavefromToolStripMenuItem.Enabled = True
 
             redraw_frontbuffer = True
             Exit Sub

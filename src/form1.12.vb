@@ -361,7 +361,7 @@ Partial Public Class Form1
         ' Time estimate scales linearly with sample count: 257970 samples are reported as 60
         ' seconds.
         log("Starting frequency analysis using FFT... Estimated time needed: " & Str(CInt(60 * n_samples_v2 / 257970)) & " seconds", True)
-        form_wait.busy_start(Me, "Performing FFT analysis on CH" & ch.ToString, 0)
+        form_wait.busy_start(Me, "Performing FFT analysis on CH" & (ch + 1).ToString, 0)
         Me.Refresh()
 
         '////////////////////////////////////////////////////////////////////////////////////////////////////////////////////////////
@@ -421,7 +421,7 @@ Partial Public Class Form1
             '/////////////////////////////////////////////////////////////////////////////////////////////////////////////////////////
             For l1 = 1 To l
                 ' //The number of element in each group
-                form_wait.busy_start(Me, "Performing FFT analysis on CH" & ch.ToString, l1 * KEEP_LAST_MODE / l)
+                form_wait.busy_start(Me, "Performing FFT analysis on CH" & (ch + 1).ToString, l1 * KEEP_LAST_MODE / l)
                 tsprogress.Value = tsprogress.Value + 1
                 ' Stage l1 combines blocks of l2 = 2^l1 points, with butterfly partners i1 = l2 /
                 ' 2 apart. For n = 8 the stages use l2 = 2, 4 and 8.
@@ -507,6 +507,7 @@ Partial Public Class Form1
 
         tsprogress.Value = tsprogress.Maximum
         log("Frequency analysis using FFT complete!", True)
+        form_wait.busy_end()
         fft_state(ch) = 2
         Select Case ch
             Case 0

@@ -947,6 +947,10 @@ posibly_a_raw_file:
         ts_skew_compare.Enabled = True
         ts_show_compare.Enabled = True
         ts_show_compare.Checked = True
+        ShowComparedWavefromToolStripMenuItem.Enabled = True
+        comp_offset = 0 ' a new compared file starts unshifted
+        compare_skew = 0
+        compare_skew_start = 0
 
         drawing_changed = True
     End Sub

@@ -67,16 +67,17 @@ Partial Public Class Form1
                                         Dim initial_state As Integer
                                         initial_state = plot(form_scanalogic2.trigger_channel_combo.SelectedIndex - 1, n_pre_trigger_samples - CInt(0.035 / sample_period_ms))
 
-                                        ' Walking backward, a type 0 match is a 0 sample just
-                                        ' before a 1 and a type 1 match is a 1 just before a 0.
+                                        ' Walking backward, a type 0 (falling) match is a 1
+                                        ' sample just before a 0, and a type 1 (rising) match a 0
+                                        ' just before a 1.
                                         ' The window is 1000 samples, and its first step compares
                                         ' the start sample with itself, so it never matches there.
                                         For i As Integer = n_pre_trigger_samples - CInt(0.035 / sample_period_ms) To n_pre_trigger_samples - CInt(0.035 / sample_period_ms) - 1000 Step -1
                                             ' And binds tighter than Or, so this reads as (type 0
-                                            ' and 1 then 0) Or (type 1 and 0 then 1). And does not
+                                            ' and 0 after 1) Or (type 1 and 1 after 0). And does not
                                             ' short-circuit, so every plot read here must stay in
                                             ' range.
-                                            If My.Forms.form_scanalogic2.trigger_type.SelectedIndex = 0 And initial_state = 1 And plot(form_scanalogic2.trigger_channel_combo.SelectedIndex - 1, i) = 0 Or My.Forms.form_scanalogic2.trigger_type.SelectedIndex = 1 And initial_state = 0 And plot(form_scanalogic2.trigger_channel_combo.SelectedIndex - 1, i) = 1 Then
+                                            If My.Forms.form_scanalogic2.trigger_type.SelectedIndex = 0 And initial_state = 0 And plot(form_scanalogic2.trigger_channel_combo.SelectedIndex - 1, i) = 1 Or My.Forms.form_scanalogic2.trigger_type.SelectedIndex = 1 And initial_state = 1 And plot(form_scanalogic2.trigger_channel_combo.SelectedIndex - 1, i) = 0 Then
                                                 ' On a backward hit the mark goes on the later
                                                 ' sample of the pair, and the GoTo skips the forward
                                                 ' search.

@@ -37,8 +37,9 @@ Partial Public Class Form1
             ts_add_marker.Enabled = False
             ts_add_measure.Enabled = False
             ts_open_compare.Enabled = False
-            form_start_fft.pop()
+            If Not show_fft Then form_start_fft.pop() ' Show FFT results brings its spectra
         Else
+            show_fft = False
             'Revert to old state
             ts_add_marker.Enabled = True
             ts_add_measure.Enabled = True
@@ -163,6 +164,7 @@ fail1:
                     If bg_fft.CancellationPending Then
                         reply.err = True
                         reply.txt = ""
+                        fft_need_rebuild(ch) = True ' its spectrum is not done
                         Exit Sub
                     End If
                     j = 2 ^ k

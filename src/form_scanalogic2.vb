@@ -280,7 +280,7 @@ Public Class form_scanalogic2
             Case 0
                 Form1.refresh_delay_in_100_ms = 1
             Case 1
-                Form1.refresh_delay_in_100_ms = 3
+                Form1.refresh_delay_in_100_ms = 2
             Case 2
                 Form1.refresh_delay_in_100_ms = 5
             Case 3

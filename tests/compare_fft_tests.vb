@@ -30,6 +30,7 @@ Public Class compare_fft_tests
                        Assert.Equal((k \ 25) Mod 2, form.plot_compare(0, k))
                    Next
                    Assert.True(form.ts_show_compare.Checked)
+                   Assert.True(form.ShowComparedWavefromToolStripMenuItem.Enabled)
                    form.ts_show_compare.PerformClick()
                    Assert.False(form.ts_show_compare.Checked)
                    Assert.False(form.ts_skew_compare.Enabled)
@@ -66,15 +67,29 @@ Public Class compare_fft_tests
         ui.run(Sub()
                    Dim form As ScanaStudio.Form1 = ui.main()
                    ui.open(ui.write_scl("tone.scl", 0.001, Function(ch, k) If(ch = 0, (k \ 50) Mod 2, (k \ 20) Mod 2)))
-                   Array.Clear(CType(form.GetType().GetField("fft_state", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Array), 0, 4)
                    form.fftch2.PerformClick()
+                   Assert.False(ScanaStudio.My.MyProject.Forms.form_wait.Visible)
                    form.fftch1.PerformClick()
-                   ' 10 kHz on CH1 and 25 kHz on CH2 at 1 MHz, over 8192 points
+                   form.fftch4.PerformClick()
+                   ' 10 kHz on CH1 and 25 kHz on CH2 and CH4 at 1 MHz, over 8192 points
                    Assert.Equal(1 / (0.001 * 8192), form.fft_step, 6)
                    Assert.InRange(peak(0, 8192) * form.fft_step, 10 - form.fft_step, 10 + form.fft_step)
                    Assert.InRange(peak(1, 8192) * form.fft_step, 25 - form.fft_step, 25 + form.fft_step)
+                   Assert.InRange(peak(3, 8192) * form.fft_step, 25 - form.fft_step, 25 + form.fft_step)
                    ' scaled to a channel's height, as the background FFT is
                    Assert.Equal(form.channel_height, Enumerable.Range(1639, 6553 - 1639 + 1).Max(Function(i) form.dft(0, i)))
+                   ' Show FFT results shows them in the FFT view, without its dialog, and leaves it
+                   form.ShowFFTresults.PerformClick()
+                   Assert.True(form.ts_fft.Checked)
+                   Assert.False(ScanaStudio.My.MyProject.Forms.form_start_fft.Visible)
+                   Dim shown As Integer = Enumerable.Range(1, 4095).OrderByDescending(Function(i) form.dft(1, i)).First()
+                   Assert.InRange(shown * form.fft_step, 25 - form.fft_step, 25 + form.fft_step)
+                   form.ShowFFTresults.PerformClick()
+                   Assert.False(form.ts_fft.Checked)
+                   ' another file: FFT of CH2 runs on its samples
+                   ui.open(ui.write_scl("tone_next.scl", 0.001, Function(ch, k) (k \ 50) Mod 2))
+                   form.fftch2.PerformClick()
+                   Assert.InRange(peak(1, 8192) * form.fft_step, 10 - form.fft_step, 10 + form.fft_step)
                End Sub)
     End Sub
 
@@ -131,6 +146,15 @@ Public Class compare_fft_tests
                    Assert.False(form.bg_fft.IsBusy)
                    Assert.False(form.ts_fft.Checked)
                    Assert.True(form.fft_need_rebuild(3))
+                   ' the stopped channel is computed when the view is opened again
+                   form.ts_fft.PerformClick()
+                   For ch As Integer = 0 To 3
+                       form.cb_fft_ch(ch).Checked = (ch = 0)
+                   Next
+                   ScanaStudio.My.MyProject.Forms.form_start_fft.but_ok.PerformClick()
+                   ui.pump(120000, Function() Not form.bg_fft.IsBusy)
+                   Assert.InRange(peak(0, 8192) * form.fft_step, 10 - form.fft_step, 10 + form.fft_step)
+                   form.ts_fft.PerformClick()
                End Sub)
     End Sub
 End Class

@@ -87,12 +87,19 @@ Public Class device_tests
     <Fact>
     Public Sub each_trigger_type_aligns_its_own_edge()
         ui.run(Sub()
-                   ' falling on CH3, then a change on any channel, at another rate and depth
-                   capture(ui.write_csv("falling.csv", 40000, Function(ch, k) If(ch = 2 And k < 3000, 1, 0)), 7, 1, 0, 3)
+                   ' falling on CH3 and rising on CH2, each just after an edge of the other kind, then a
+                   ' change on any channel, at other rates and depths: TRIG marks the trigger edge
+                   capture(ui.write_csv("falling.csv", 40000, Function(ch, k) If(ch = 2 And k >= 2900 And k < 3000, 1, 0)), 7, 1, 0, 3)
                    Dim pre As Integer = ui.main().n_pre_trigger_samples
                    Assert.Equal(19840, ui.main().n_samples_v2)
                    Assert.Equal(1, ScanaStudio.general_functions.plot(2, pre - 1))
                    Assert.Equal(0, ScanaStudio.general_functions.plot(2, pre))
+                   Assert.Equal(pre, ui.main().markers(ui.main().index_of_trigger_marker))
+                   capture(ui.write_csv("rising.csv", 40000, Function(ch, k) If(ch = 1 And k >= 7900 And k < 8000, 0, 1)), 4, 1, 1, 2)
+                   pre = ui.main().n_pre_trigger_samples
+                   Assert.Equal(0, ScanaStudio.general_functions.plot(1, pre - 1))
+                   Assert.Equal(1, ScanaStudio.general_functions.plot(1, pre))
+                   Assert.Equal(pre, ui.main().markers(ui.main().index_of_trigger_marker))
                    capture(ui.write_csv("change.csv", 40000, Function(ch, k) If(ch = 0 And k >= 8000, 1, 0)), 4, 0, 2, 0)
                    pre = ui.main().n_pre_trigger_samples
                    Assert.Equal(0, ScanaStudio.general_functions.plot(0, pre - 1))
