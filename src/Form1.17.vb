@@ -600,7 +600,7 @@ after_error_handling:
                     j = 0
                     While active_decoders(i).std_bytes(j).start_sample <> active_decoders(i).std_bytes(j).stop_sample
                         With active_decoders(i).std_bytes(j).dec_text(0)
-                            text = .pre_txt & If(dec_show_in_hex.Checked, .txt_hex, .txt_decimal) & .post_text
+                            text = .pre_txt & If(dec_show_in_hex.Checked And .txt_hex <> "", .txt_hex, .txt_decimal) & .post_text ' as the view shows it
                         End With
                         report.WriteLine("<tr><td>" & get_formated_time2(active_decoders(i).std_bytes(j).start_sample * sample_period_ms) & "</td><td>" & System.Net.WebUtility.HtmlEncode(text) & "</td></tr>")
                         j += 1

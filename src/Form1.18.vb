@@ -612,11 +612,25 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ChangeLanguage(ByVal lang As String)
         Dim ctrl As Control
-        ' Only direct children of the form are iterated. Controls nested inside containers, and
-        ' ToolStrip items, do not get the resources reapplied here.
+        Dim new_version As Boolean = ts_new_version.Visible ' the update check decides it
+        ' Only direct children of the form are iterated, with the items of the menu, tool and
+        ' status strips. Controls nested inside containers do not get the resources reapplied here.
         For Each ctrl In Me.Controls
             Dim resources As New System.ComponentModel.ComponentResourceManager(GetType(Form1))
             resources.ApplyResources(ctrl, ctrl.Name, New CultureInfo(lang))
+            If TypeOf ctrl Is ToolStrip Then apply_items_language(CType(ctrl, ToolStrip).Items, resources, lang)
+        Next
+        ts_new_version.Visible = new_version
+    End Sub
+
+    ''' <summary>
+    ''' ApplyResources on a strip does not reach its items: each item, and its drop-down items,
+    ''' gets its own.
+    ''' </summary>
+    Private Sub apply_items_language(ByVal items As ToolStripItemCollection, ByVal resources As System.ComponentModel.ComponentResourceManager, ByVal lang As String)
+        For Each item As ToolStripItem In items
+            resources.ApplyResources(item, item.Name, New CultureInfo(lang))
+            If TypeOf item Is ToolStripDropDownItem Then apply_items_language(CType(item, ToolStripDropDownItem).DropDownItems, resources, lang)
         Next
     End Sub
 

@@ -163,6 +163,11 @@ Public Class form_dec_main
         Dim byte_val As Integer
         Dim i As Integer
 
+        ' Mono reads the cells of the new row as empty until the row is added: handled again then.
+        If DataGridView1.Rows(e.RowIndex).IsNewRow Then
+            DataGridView1.BeginInvoke(New DataGridViewCellEventHandler(AddressOf DataGridView1_CellEndEdit), sender, e)
+            Exit Sub
+        End If
         Select Case e.ColumnIndex
             Case 0 'decimal
                 byte_val = CInt(Val(DataGridView1.Item(e.ColumnIndex, e.RowIndex).Value))

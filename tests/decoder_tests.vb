@@ -279,6 +279,12 @@ Public Class decoder_tests
                    Assert.Equal(1, can_decoders(active_decoders(0).n).channel)
                    Assert.Equal(2, can_decoders(active_decoders(1).n).channel)
                    Assert.Equal(lin_used, lin_decoders.Select(Function(l) l.used).ToArray())
+                   ' the report gives in decimal what has no hexadecimal form, as the view does
+                   ui.main().dec_show_in_hex.Checked = True
+                   ui.main().write_decoding_report()
+                   Dim report As String = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "dec_report.htm")
+                   Assert.Contains("Data length code: 2 Bytes", report)
+                   Assert.Contains("Data: 0x11", report)
                End Sub)
     End Sub
 
@@ -393,6 +399,27 @@ Public Class decoder_tests
                    Assert.False(decode("uart"))
                    Assert.Contains(ui.messages, Function(m) m.Contains("Please define a BAUD rate first"))
                    Assert.Contains(ui.messages, Function(m) m.Contains("Sampling frequency too low"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub a_byte_typed_into_the_watch_list_is_kept_and_watched()
+        ui.run(Sub()
+                   Dim panel As ScanaStudio.form_dec_main = ScanaStudio.My.MyProject.Forms.form_dec_main
+                   ui.open_panel(ui.main().tsbutton_show_decoder_main, panel)
+                   panel.Button15.PerformClick()
+                   Dim grid As DataGridView = panel.DataGridView1
+                   For Each typed As String In {"3C", "0x41"}
+                       grid.CurrentCell = grid.Item(1, grid.NewRowIndex)
+                       grid.BeginEdit(True)
+                       grid.EditingControl.Text = typed
+                       grid.EndEdit()
+                       ui.pump(100)
+                   Next
+                   Assert.Equal({"60", "0x3C", "<"}, {CStr(grid.Item(0, 0).Value), CStr(grid.Item(1, 0).Value), CStr(grid.Item(2, 0).Value)})
+                   Assert.Equal(2, ui.main().n_highligh_bytes)
+                   Assert.Equal({60, 65}, ui.main().highlight_bytes.Take(2).ToArray())
+                   panel.Button15.PerformClick()
                End Sub)
     End Sub
 
