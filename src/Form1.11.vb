@@ -712,10 +712,11 @@ Partial Public Class Form1
             SaveFileDialog1.FileName = ""
             SaveFileDialog1.ShowDialog()
 
-            ' An empty file name means the dialog was cancelled; timer_stay_alive is re-enabled
-            ' and nothing is saved.
+            ' An empty file name means the dialog was cancelled; timer_stay_alive is re-enabled,
+            ' nothing is saved and the program stays open.
             If (SaveFileDialog1.FileName = "") Then
                 timer_stay_alive.Enabled = True
+                closing_app = False
                 Exit Sub
 
             End If

@@ -552,6 +552,7 @@ Partial Public Class Form1
         clear_decoding(2)
         clear_decoding(3)
         clear_fft()
+        fft_set_all_channels_need_rebuild()
         clear_all_gen_signals()
 
         marker_count = 0

@@ -29,6 +29,13 @@ Partial Public Class Form1
             fft_need_rebuild(i) = True
             fft_state(i) = 0 ' FFT of CHn runs again on the new samples
         Next
+        ' The spectra of the earlier data are neither shown nor ticked.
+        Array.Clear(fft_plot, 0, fft_plot.Length)
+        Array.Clear(dft, 0, dft.Length)
+        fftch1.Checked = False
+        fftch2.Checked = False
+        fftch3.Checked = False
+        fftch4.Checked = False
         show_fft = False
     End Sub
     Public Sub update_recent_file_menu()

@@ -530,8 +530,9 @@ Partial Public Class Form1
         Dim ms As Integer
         Dim us As Integer
         Dim tmp As Double
-        ' A whole unit carries into the higher field, and the microseconds are rounded. Run time
-        ' grows with t, and the last loop runs about 1000 times per unit.
+        ' t is rounded to the microsecond first, so a whole unit carries into the higher field. Run
+        ' time grows with t, and the last loop runs about 1000 times per unit.
+        t = Math.Round(t * 1000) / 1000
         While t >= 1000
             t -= 1000
             ms += 1

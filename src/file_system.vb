@@ -699,6 +699,7 @@ MSS:
             Form1.ts_show_compare.Enabled = True
             Form1.ts_show_compare.Checked = True
             Form1.ShowComparedWavefromToolStripMenuItem.Enabled = True
+            Form1.ShowComparedWavefromToolStripMenuItem.Checked = True
 
             redraw_frontbuffer = True
             Exit Sub

@@ -948,6 +948,7 @@ posibly_a_raw_file:
         ts_show_compare.Enabled = True
         ts_show_compare.Checked = True
         ShowComparedWavefromToolStripMenuItem.Enabled = True
+        ShowComparedWavefromToolStripMenuItem.Checked = True
         comp_offset = 0 ' a new compared file starts unshifted
         compare_skew = 0
         compare_skew_start = 0

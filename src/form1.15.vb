@@ -151,6 +151,7 @@ Check_device_state_again:
         hid_ret = avr_hid.hid_write(usb_data)
 
         loaded_file_name = "New workspace"
+        new_work_space = True
         changes_occured = True
         update_title()
         drawing_changed = True

@@ -31,7 +31,7 @@ Public Class compare_fft_tests
                    Next
                    Assert.True(form.ts_show_compare.Checked)
                    Assert.True(form.ShowComparedWavefromToolStripMenuItem.Enabled)
-                   form.ts_show_compare.PerformClick()
+                   form.ShowComparedWavefromToolStripMenuItem.PerformClick()
                    Assert.False(form.ts_show_compare.Checked)
                    Assert.False(form.ts_skew_compare.Enabled)
                    ' Compare with last capture
@@ -90,6 +90,15 @@ Public Class compare_fft_tests
                    ui.open(ui.write_scl("tone_next.scl", 0.001, Function(ch, k) (k \ 50) Mod 2))
                    form.fftch2.PerformClick()
                    Assert.InRange(peak(1, 8192) * form.fft_step, 10 - form.fft_step, 10 + form.fft_step)
+                   ' and the spectra of the earlier file are gone
+                   Assert.Equal(0, Enumerable.Range(0, 8192).Max(Function(i) form.dft(3, i)))
+                   Assert.False(form.fftch4.Checked)
+                   ' nor after File > New, where FFT of CH1 runs on its empty samples
+                   ui.answer = DialogResult.Yes
+                   form.StartNewToolStripMenuItem.PerformClick()
+                   ui.answer = DialogResult.OK
+                   form.fftch1.PerformClick()
+                   Assert.Equal(0, Enumerable.Range(1, 8191).Max(Function(i) form.dft(1, i)))
                End Sub)
     End Sub
 

@@ -72,8 +72,16 @@ Public Class device_tests
         ui.run(Sub()
                    Dim last As String = AppDomain.CurrentDomain.BaseDirectory & "last_capture.sst"
                    If File.Exists(last) Then File.Delete(last)
+                   Dim opened As String = ui.temp_file("opened.sst")
+                   ScanaStudio.file_system.save_workspace(opened)
+                   ui.open(opened)
+                   Dim before As Byte() = File.ReadAllBytes(opened)
                    capture(edge_input(1, 5000), 4, 0, 1, 2)
                    Dim form As ScanaStudio.Form1 = ui.main()
+                   ' Save asks for a name for the capture; cancelled, the opened workspace is unchanged
+                   ui.file_answer = Nothing
+                   form.SaveDataStreamToolStripMenuItem.PerformClick()
+                   Assert.Equal(before, File.ReadAllBytes(opened))
                    Dim pre As Integer = form.n_pre_trigger_samples
                    Assert.Equal(9920, form.n_samples_v2)
                    Assert.Equal(0, ScanaStudio.general_functions.plot(1, pre - 1))
@@ -190,6 +198,14 @@ Public Class device_tests
                    Assert.True(form.Visible)
                    Assert.True(form.timer_stay_alive.Enabled)
                    ' a save after the cancelled exit does not close the program
+                   Assert.False(form.closing_app)
+                   ' nor after Yes and a cancelled save dialog
+                   ui.answer = DialogResult.Yes
+                   ui.file_answer = Nothing
+                   form.new_work_space = True
+                   form.Close()
+                   ui.answer = DialogResult.OK
+                   Assert.True(form.Visible)
                    Assert.False(form.closing_app)
                    ui.file_answer = ui.temp_file("after_exit.sst")
                    If File.Exists(ui.file_answer) Then File.Delete(ui.file_answer)

@@ -23,6 +23,8 @@ Public Class waveform_view_tests
                    Assert.Equal("000 : 005 : 000 us", form.get_formated_time2(5))
                    Assert.Equal("001 : 000 : 300 us", form.get_formated_time2(1000.3))
                    Assert.Equal("000 : 000 : 300 us", form.get_formated_time2(300 * 0.001))
+                   Assert.Equal("000 : 005 : 000 us", form.get_formated_time2(12499 * 0.0004))
+                   Assert.Equal("001 : 000 : 000 us", form.get_formated_time2(999.9996))
                    Assert.False(form.mouse_in_legend_region)
                    ui.mouse("MouseMove", 40, ui.y_of(1))
                    Assert.True(form.mouse_in_legend_region)
