@@ -613,12 +613,13 @@ Partial Public Class Form1
     Private Sub ChangeLanguage(ByVal lang As String)
         Dim ctrl As Control
         Dim new_version As Boolean = ts_new_version.Visible ' the update check decides it
-        ' Only direct children of the form are iterated, with the items of the menu, tool and
-        ' status strips. Controls nested inside containers do not get the resources reapplied here.
+        ' Only direct children of the form are iterated, with the items of the menu and tool
+        ' strips. Controls nested inside containers do not get the resources reapplied here, nor
+        ' do the status strip's items, whose texts follow the device state.
         For Each ctrl In Me.Controls
             Dim resources As New System.ComponentModel.ComponentResourceManager(GetType(Form1))
             resources.ApplyResources(ctrl, ctrl.Name, New CultureInfo(lang))
-            If TypeOf ctrl Is ToolStrip Then apply_items_language(CType(ctrl, ToolStrip).Items, resources, lang)
+            If TypeOf ctrl Is ToolStrip And Not TypeOf ctrl Is StatusStrip Then apply_items_language(CType(ctrl, ToolStrip).Items, resources, lang)
         Next
         ts_new_version.Visible = new_version
     End Sub

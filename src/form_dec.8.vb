@@ -25,6 +25,13 @@ Partial Public Class form_dec
             can_baud_text.Text = can_decoders(ref_n_dec).baud_txt
         End If
         Dim channel As Integer = can_ch_combo.SelectedIndex
+        ' An empty box becomes "0" so the conversions below do not fail, and the check below
+        ' then rejects it before any decoder or slot is touched.
+        If can_baud_text.Text = "" Then can_baud_text.Text = "0"
+        If Val(can_baud_text.Text) < 1 Then
+            MsgBox("Please define a BAUD rate first", , "SCANALOGIC 2")
+            Return False
+        End If
         Dim g As Integer
 
         For g = 0 To 7
@@ -88,13 +95,6 @@ next_decoder:
         Next
         current_n_decoder = active_decoders(dec_n).n
 
-        ' An empty box becomes "0" so the conversions below do not fail, and the check below
-        ' then rejects it.
-        If can_baud_text.Text = "" Then can_baud_text.Text = "0"
-        If Val(can_baud_text.Text) < 1 Then
-            MsgBox("Please define a BAUD rate first", , "SCANALOGIC 2")
-            Return False
-        End If
         ' The detected rate is offered only when the warning option is checked. The user may
         ' keep the typed rate.
         If can_baud_rate_incorrect_warning.Checked = True Then

@@ -271,6 +271,11 @@ Public Class decoder_tests
                    Dim lin_used As Boolean() = lin_decoders.Select(Function(l) l.used).ToArray()
                    wizard().can_baud_text.Text = "10000" : wizard().can_baud_rate_incorrect_warning.Checked = False
                    wizard().can_ch_combo.SelectedIndex = 1
+                   ' an empty baud rate is refused and takes no slot
+                   wizard().can_baud_text.Text = ""
+                   Assert.False(decode("can"))
+                   Assert.True(active_decoders.All(Function(d) d.id = ""))
+                   wizard().can_baud_text.Text = "10000"
                    Assert.True(decode("can"))
                    wizard().can_ch_combo.SelectedIndex = 2
                    Assert.True(decode("can"))

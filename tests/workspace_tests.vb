@@ -154,11 +154,14 @@ Public Class workspace_tests
                    about.but_ok.PerformClick()
                    Assert.False(about.Visible)
                    Dim new_version As Boolean = form.ts_new_version.Visible
+                   Dim status As String = form.device_status_label.Text
                    form.FrenchToolStripMenuItem.PerformClick()
                    Assert.Equal("Astuce", form.hint_box.Text)
                    Assert.Equal("&Fichier", form.FileToolStripMenuItem.Text)
                    Assert.Equal("Configuration de l'appareil", form.ts_config.ToolTipText)
+                   ' the new-version button and the device status stay as they were
                    Assert.Equal(new_version, form.ts_new_version.Visible)
+                   Assert.Equal(status, form.device_status_label.Text)
                    form.EnglishDefaultToolStripMenuItem.PerformClick()
                    Assert.Equal("Hint", form.hint_box.Text)
                    Assert.Equal("&File", form.FileToolStripMenuItem.Text)
