@@ -255,7 +255,7 @@ Partial Public Class Form1
                 ' Drops characters from the end until the name's pixel width fits that span.
                 While leg_ch.length > max_text_len
                     k = k + 1
-                    leg_ch.text = Mid(setting_legend(i), 1, leg_ch.text.Length - k)
+                    leg_ch.text = Mid(setting_legend(i), 1, setting_legend(i).Length - k)
                     leg_ch.length = glutBitmapLength(name_font, leg_ch.text) * x_fact
                 End While
 
