@@ -30,6 +30,12 @@ Partial Public Class Form1
         Dim sample_height As Single = 2 / form_main.PictureBox1.Height 'h pixel equivalent: gl unit
         Dim yoffset As Single = -1 'moves channels of 1/2 the height of screen down (-1*h)
 
+        Dim zz As Single = 4 * glg_scale(True)
+        ' t is updated before xw1 and xw2 use it, so the box drawn in this call sits at the
+        ' current mouse position. Example: mouse_x 50 with 8 px per sample gives
+        ' Floor(6.25 + 0.5) = 6.
+        t = Math.Floor((mouse_x / zz) + 0.5)
+
         'Convert X (sample) to gloffset (x coordinate)
         xw1 = glc_samples_to_gloffset(start_sample() + t)
         ' The box covers block_clipboard_size samples starting t samples right of the first
@@ -39,11 +45,6 @@ Partial Public Class Form1
         'Convert y (channel) to gloffset (y coordinate)
         yw1 = ((line_base(mouse_cur_channel) + channel_height) * sample_height) + yoffset
         yw2 = (line_base(mouse_cur_channel) * sample_height) + yoffset
-        Dim zz As Single = 4 * glg_scale(True)
-        ' t is updated only after xw1 and xw2 have used it, so the box drawn in this call sits at
-        ' the position from the previous call. Example: mouse_x 50 with 8 px per sample gives
-        ' Floor(6.25 + 0.5) = 6.
-        t = Math.Floor((mouse_x / zz) + 0.5)
 
         ' The first quad is the cursor-coloured frame, 5 px larger on every side; the
         ' channel-coloured quad is drawn over it, so the frame shows only as a border.
@@ -616,7 +617,7 @@ Partial Public Class Form1
         Dim arrbytReturn() As Byte 'the file's content
         'gzip-compress the selected file
         Dim sourcestream As IO.Stream = objreader.BaseStream
-        ReDim arrbytReturn(CInt(sourcestream.Length))
+        ReDim arrbytReturn(CInt(sourcestream.Length) - 1)
         sourcestream.Read(arrbytReturn, 0, arrbytReturn.Length)
         sourcestream.Close()
         'open target file as output stream and gzip-compress the selected file before saving it

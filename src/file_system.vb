@@ -909,7 +909,7 @@ MSS:
         End Using
         Dim srReader As New IO.StreamReader(path)
         Dim strmInput As Stream = srReader.BaseStream
-        Dim ByteInput(strmInput.Length) As Byte
+        Dim ByteInput(strmInput.Length - 1) As Byte
         strmInput.Read(ByteInput, 0, ByteInput.Length)
         strmInput.Close()
         Dim tmpStrm As FileStream = File.Create(path)
