@@ -528,6 +528,7 @@ Partial Public Class Form1
         If SaveFileDialog1.FilterIndex = 3 Then b.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
         If SaveFileDialog1.FilterIndex = 4 Then b.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
         If SaveFileDialog1.FilterIndex = 5 Then b.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Png)
+        b.Dispose()
 
         ' This forces the next paint to restore the normal view, including anything left out for
         ' the export.
