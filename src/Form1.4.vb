@@ -78,7 +78,7 @@ Partial Public Class Form1
     ''' and scales it.
     ''' </summary>
     Public Sub line(ByVal line_width As Single)
-        Tao.OpenGl.Gl.glLineWidth(1.0!)
+        Tao.OpenGl.Gl.glLineWidth(line_width)
         Tao.OpenGl.Gl.glBegin(Tao.OpenGl.Gl.GL_LINES)
         Tao.OpenGl.Gl.glColor3f(0.0, 1.0, 0.5)
 
@@ -359,6 +359,7 @@ Partial Public Class Form1
             b.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Png)
         Else
         End If
+        b.Dispose()
 
     End Sub
 
@@ -417,7 +418,7 @@ Partial Public Class Form1
         view_start_sample = start_sample()
         offset = glg_offset_scaled(True)
         gl_offset = glg_offset(True)
-        gls_start_sample(last_view_mid_sample - (samples_per_screen() / 1))
+        gls_start_sample(last_view_mid_sample - (samples_per_screen() / 2))
         redraw_frontbuffer = True
     End Sub
 
@@ -446,6 +447,7 @@ Partial Public Class Form1
         ' Legacy .scl layout, read strictly in this order: header, sample period, sample count, 4
         ' channels of samples, markers, then dt links.
         Reader = New StreamReader(filename)
+        Try
         line = Reader.ReadLine
         ' The first line must contain "scanalogic" in lower case; anything else is rejected.
         If InStr(line, "scanalogic") > 0 Then
@@ -526,7 +528,9 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        Reader.Close()
+        Finally
+            Reader.Close()
+        End Try
     End Sub
 
     Private Sub OpenFileDialog1_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk

@@ -596,7 +596,7 @@ Module file_system
             Form1.update_title()
             If form_main.main_user_comments.Text <> "~ User comments ~" & vbCrLf & "~~~~~~~~~~~~~~~~~" & vbCrLf & "User can type here any comments relative to the waveform." & vbCrLf & "Those comments are preserved and saved in the .SST (ScanaStudio Workspace) file along with the waveform, decoders, and all other configurations." Then Form1.user_comment_blink_timer.Enabled = True
             If form_main.main_tabs.SelectedIndex <> 0 Then form_main.main_tabs.SelectedIndex = 0
-            Form1.gls_start_sample(Form1.last_view_mid_sample - CInt(Form1.samples_per_screen() / 1))
+            Form1.gls_start_sample(Form1.last_view_mid_sample - CInt(Form1.samples_per_screen() / 2))
             Exit Sub
         End If
 MSS:
