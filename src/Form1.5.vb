@@ -142,6 +142,8 @@ Partial Public Class Form1
 
                         fileReade.Close()
                         fileReader.Close()
+                        Kill("scanalogic_temp.scl")
+                        restore_gz_name(load_from_gz, file_bck)
                         Cursor = Cursors.Arrow
                         sampling_done = False
                         form_wait.busy_end()
@@ -219,6 +221,7 @@ Partial Public Class Form1
                             log("Error opening file.", True)
 
                             fileReader.Close()
+                            restore_gz_name(load_from_gz, file_bck)
                             Cursor = Cursors.Arrow
                             sampling_done = False
                             form_wait.busy_end()
@@ -254,6 +257,7 @@ Partial Public Class Form1
                             log("Error opening file.", True)
 
                             fileReader.Close()
+                            restore_gz_name(load_from_gz, file_bck)
                             Cursor = Cursors.Arrow
                             sampling_done = False
                             form_wait.busy_end()
@@ -277,6 +281,7 @@ Partial Public Class Form1
                             log("Error opening file.", True)
 
                             fileReader.Close()
+                            restore_gz_name(load_from_gz, file_bck)
                             Cursor = Cursors.Arrow
                             sampling_done = False
                             form_wait.busy_end()
@@ -329,7 +334,7 @@ Partial Public Class Form1
 
                         For i = 0 To 7
                             active_decoders(i).id = ""
-                            uart_decoders(0).used = False
+                            uart_decoders(i).used = False
                         Next
 
 
@@ -666,6 +671,7 @@ get_out:
                         log("Error opening file.", True)
 
                         fileReader.Close()
+                        restore_gz_name(load_from_gz, file_bck)
                         Cursor = Cursors.Arrow
                         sampling_done = False
                         form_wait.busy_end()
@@ -804,6 +810,13 @@ end_update_recent_files:
 
         redraw_frontbuffer = True
 
+    End Sub
+
+    Private Sub restore_gz_name(ByVal from_gz As Boolean, ByVal original_name As String)
+        If from_gz Then
+            System.IO.File.Delete(OpenFileDialog1.FileName)
+            OpenFileDialog1.FileName = original_name
+        End If
     End Sub
 
 End Class
