@@ -116,7 +116,7 @@ Partial Public Class Form1
         Next i
         For i = 0 To 7
             active_decoders(i).id = ""
-            uart_decoders(0).used = False
+            uart_decoders(i).used = False
         Next
     End Sub
     ''' <summary>
@@ -229,7 +229,9 @@ Partial Public Class Form1
         End If
         Using GPath As New Drawing2D.GraphicsPath
             RoundRectPath(GPath, Rect, ArcSize)
-            gr.DrawPath(New Pen(Color1), GPath)
+            Using draw_pen As New Pen(Color1)
+                gr.DrawPath(draw_pen, GPath)
+            End Using
         End Using
     End Sub
     ''' <summary>
@@ -238,7 +240,9 @@ Partial Public Class Form1
     Private Sub FillRoundRect(ByVal gr As Graphics, ByVal Rect As Rectangle, ByVal Color1 As Color, ByVal ArcSize As Integer)
         Using GPath As New Drawing2D.GraphicsPath
             RoundRectPath(GPath, Rect, ArcSize)
-            gr.FillPath(New SolidBrush(Color1), GPath)
+            Using fill_brush As New SolidBrush(Color1)
+                gr.FillPath(fill_brush, GPath)
+            End Using
         End Using
     End Sub
 
@@ -661,8 +665,8 @@ next_byte:
         Gl.glMatrixMode(Gl.GL_MODELVIEW)
         Gl.glLoadIdentity()
 
+        Gl.glPushAttrib(Gl.GL_DEPTH_BUFFER_BIT Or Gl.GL_LIGHTING_BIT)
         Gl.glDisable(Gl.GL_DEPTH_TEST)
-        Gl.glPushAttrib(Gl.GL_DEPTH_BUFFER_BIT)
 
         Gl.glDisable(Gl.GL_LIGHTING)
         Dim texture_status As Integer
