@@ -235,7 +235,7 @@ Partial Public Class Form1
 
                     LefUp.X = left_margin + line_end * tmp
                     LefUp.Y = CSng(line_base(j))
-                    RightDown.X = LefUp.X + left_margin + (last_sample - line_end) * tmp
+                    RightDown.X = LefUp.X + (last_sample - line_end) * tmp
                     RightDown.Y = CSng(line_base(j) + channel_height)
                     LefUp.X *= gl_x_unit
                     LefUp.X += gl_x_offset
@@ -297,9 +297,9 @@ Partial Public Class Form1
 
 
             LefUp.X = left_margin + CInt(sample_counter_local * tmp)
-            LefUp.Y = (CInt((line_base(j) - channel_height * plot(j, sample_counter_local))))
+            LefUp.Y = (CInt((line_base(j) + channel_height * plot(j, sample_counter_local))))
             RightDown.X = CInt(left_margin + CInt(n_samples_v2 * tmp))
-            RightDown.Y = (CInt((line_base(j) - channel_height * plot(j, sample_counter_local))))
+            RightDown.Y = (CInt((line_base(j) + channel_height * plot(j, sample_counter_local))))
             LefUp.X *= gl_x_unit
             LefUp.X += gl_x_offset
             LefUp.Y *= gl_y_unit
