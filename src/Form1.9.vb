@@ -59,9 +59,9 @@ Partial Public Class Form1
                 curr_hl_delta_t = hl_delta_t
                 'draw it.
                 If curr_hl_delta_t = i Or moving_dt = i Then
-                    ' Holds the hovered index rather than i, so it stays 999 unless a visible dt
-                    ' is highlighted.
-                    dt_box_to_draw = curr_hl_delta_t
+                    ' Holds i, so it stays 999 unless a visible dt is highlighted or being
+                    ' dragged.
+                    dt_box_to_draw = i
                     'BARS top and bottom
                     Gl.glBegin(Gl.GL_QUADS)
                     ' Dividing by 355 dims each channel to about 72%; for example 255 gives 0.72.
