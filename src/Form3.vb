@@ -9,7 +9,7 @@ Public Class Form3
     Dim envelope_frequency As Double
     Dim old_data_direction_combo
     Private Sub Form3_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-
+        old_data_direction_combo = form_scanalogic2.data_direction_combo.SelectedIndex
     End Sub
 
     Private Sub Form3_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
@@ -325,7 +325,7 @@ Public Class Form3
 
         Form1.log("Data generated on Channel " & (target_channel_index + 1).ToString & ".", 1) 'LOG
         Form1.log("Device have been set to generator mode.", 1)
-        ' Index 1 is generator mode. Cancel and Escape restore the index saved at load instead.
+        ' Index 1 is generator mode. Cancel and Escape restore the index saved at activation instead.
         form_scanalogic2.data_direction_combo.SelectedIndex = 1
 
     End Sub
