@@ -803,7 +803,7 @@ Partial Class Form_sl2_gen
         Me.pwm_lag.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.pwm_lag.Location = New System.Drawing.Point(69, 194)
-        Me.pwm_lag.Maximum = 360
+        Me.pwm_lag.Maximum = 369
         Me.pwm_lag.Name = "pwm_lag"
         Me.pwm_lag.Size = New System.Drawing.Size(205, 16)
         Me.pwm_lag.TabIndex = 58
