@@ -20,7 +20,8 @@ Module dynamic_translate
         Form1.update_last_mid_position()
 
         'Check for end
-        If Math.Abs(Translation) < 0.00009 Then
+        If current_translate_step >= STEPS AndAlso Math.Abs(Translation) < 0.00009 Then
+            current_translate_step = 0
             finished = True
         End If
         Return finished
