@@ -15,7 +15,8 @@ Module dynamic_zoom
         Dim zoom_factor As Single = get_factor(current_zoom_step, z0, z1)
         Form1.gl_zoom(zoom_factor, fractional_selected_sample)
         'Check for end
-        If Math.Abs(1 - zoom_factor) < 0.00009 Then
+        If current_zoom_step >= STEPS Then
+            current_zoom_step = 0
             finished = True
         End If
         Return finished
