@@ -377,12 +377,27 @@ Partial Public Class Form1
     End Sub
 
     Private Sub DeleteMarkerToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteMarkerToolStripMenuItem1.Click
-        Dim i As Integer
+        Dim i, j As Integer
+
+        For i = 0 To (dt_count - 1)
+            If dt1(i) = curr_hl_marker Or dt2(i) = curr_hl_marker Then
+                MsgBox("Cannot delete marker because one or more time measurements are linked to that marker" & vbCrLf & "Delete time measurements first", , "SCANALOGIC 2")
+                Exit Sub
+            End If
+        Next
 
         ' The undo snapshot is saved before the marker arrays are shifted.
         add_undo_data()
 
         For i = curr_hl_marker To marker_count
+            For j = 0 To (dt_count - 1)
+                If dt1(j) = i Then
+                    dt1(j) = i - 1
+                End If
+                If dt2(j) = i Then
+                    dt2(j) = i - 1
+                End If
+            Next
             markers(i) = markers(i + 1)
             markers_names(i) = markers_names(i + 1)
         Next
@@ -505,8 +520,8 @@ a_device_is_online:
             form_scanalogic2.date_mani.Text = "Production date: " + a.ToString
             form_scanalogic2.Label_device_fwv.Text = "Device FW version: " + device_version_maj.ToString + "." + device_version_min.ToString
 
-            ' Both parts are tested separately, so 1.1 shows the delay field but 2.0 hides it.
-            If ((device_version_maj >= 1) And (device_version_min > 0)) Then
+            ' Any version newer than 1.0 shows the delay field, so 1.1 and 2.0 both show it.
+            If ((device_version_maj > 1) Or ((device_version_maj = 1) And (device_version_min > 0))) Then
                 form_scanalogic2.Label21.Visible = True
                 form_scanalogic2.Label52.Visible = True
                 form_scanalogic2.after_trigger_delay.Visible = True
