@@ -170,6 +170,8 @@ Check_device_state_again:
         usb_data = avr_hid.hid_read()
         If usb_data Is Nothing Then
             delay = 5
+            ReDim usb_data(avr_hid.hid_report_lenght - 1)
+            current_device_busy = False
             Exit Sub
         ElseIf usb_data(0) = 0 Then
             device_online = False
@@ -498,6 +500,7 @@ Check_device_state_again:
             sampling_stopwatch.Stop()
 
             usb_data = avr_hid.hid_read()
+            If usb_data Is Nothing Then ReDim usb_data(avr_hid.hid_report_lenght - 1)
 
             If usb_data(0) = 5 Then
 
