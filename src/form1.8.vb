@@ -261,7 +261,7 @@ Partial Public Class Form1
                 Continue For
             End If
             If sampling_done = False Then
-                Return
+                Exit For
             End If
             ' glLineWidth is not allowed between glBegin and glEnd, so it is set before the line
             ' batch opens.
@@ -402,7 +402,7 @@ hotspots_done:
                     Gl.glEnd()
                     'zone between each channel
                     cur_left.X = left_margin + prev_sample * fakescaleX
-                    cur_right.X = cur_left.X + left_margin + (current_sample - prev_sample) * fakescaleX
+                    cur_right.X = cur_left.X + (current_sample - prev_sample) * fakescaleX
                     cur_left.Y = line_base(i)
                     cur_right.Y = line_base(i) + channel_height
                     cur_left.X = cur_left.X * FlipH + cur_trans_x
