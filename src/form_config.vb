@@ -73,7 +73,9 @@ Public Class form_config
         ' This discards any unsaved in-memory changes to My.Settings and rereads the stored
         ' values.
         My.Settings.Reload()
-        ColorDialog1.CustomColors(0) = Color.Beige.ToArgb
+        Dim custom_cols As Integer() = ColorDialog1.CustomColors
+        custom_cols(0) = ColorTranslator.ToWin32(Color.Beige)
+        ColorDialog1.CustomColors = custom_cols
 
         ' Swatches are overwritten only for non-Empty stored colours. For an Empty entry the
         ' swatch keeps what it already showed: the designer default or the previously loaded
