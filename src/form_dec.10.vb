@@ -333,7 +333,6 @@ Partial Public Class form_dec
     Private Sub but_prev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles but_prev.Click
         Select Case add_dec_selected_step
             Case 1
-                add_dec_selected_step -= 1
                 ' A dec_to_edit of -1 means a new decoder is being added, so there is nothing to
                 ' remove.
                 If (dec_to_edit <> -1) Then
@@ -346,6 +345,7 @@ Partial Public Class form_dec
                     ' Resets to -1 so the removed decoder is not removed again or edited later.
                     dec_to_edit = -1
                 End If
+                add_dec_selected_step -= 1
             Case 0
 
         End Select
