@@ -338,6 +338,7 @@ found_start_bit:
                                 maple_decoders(current_n_decoder).bytes(clk_ch, 5, tmp2) = maple_decoders(current_n_decoder).bytes(clk_ch, 2, tmp2)
                                 maple_decoders(current_n_decoder).bytes(clk_ch, 2, tmp2) = 0
                                 bit_count_bytes = 0
+                                vdata = 0
                                 ' tmp2 - 1 is the last byte record. tmp2 is at least 1 here
                                 ' because the header record was already counted.
                                 maple_decoders(current_n_decoder).bytes(clk_ch, 9, tmp2) = maple_decoders(current_n_decoder).bytes(clk_ch, 3, tmp2 - 1)
