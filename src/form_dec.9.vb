@@ -50,13 +50,17 @@ Partial Public Class form_dec
         If baud_rate_incorrect_warning.Checked Then
             ' The Yes/No answer is kept here and only applied to text_baud after the decoder slots
             ' are assigned.
-            If (CInt(text_baud.Text) <> detect_baud(dec_line)) Then
+            If (Val(text_baud.Text) <> detect_baud(dec_line)) Then
                 auto_detected_baud = MsgBox("The data you are trying to decode seem to be in " & detect_baud(dec_line).ToString & " BAUD" & vbCrLf & "Use this BAUD rate?", MsgBoxStyle.YesNo, "SCANALOGIC 2")
             End If
         End If
         Dim baud, t_sample_period As Object
         Dim bits_per_trans As Integer
-        baud = CInt(text_baud.Text)
+        If auto_detected_baud = MsgBoxResult.Yes Then
+            baud = detect_baud(dec_line)
+        Else
+            baud = CInt(text_baud.Text)
+        End If
         ' This is the bit time in milliseconds. For example, 9600 baud gives about 0.104 ms. At a
         ' sample period of 0.001 ms that is 104 samples per bit.
         t_sample_period = (1 / baud) * 1000
@@ -104,6 +108,11 @@ Partial Public Class form_dec
                 End If
             Next
         Else
+            For n As Integer = 0 To 7
+                If n <> dec_to_edit And (active_decoders(n).id = "uart") And uart_decoders(active_decoders(n).n).channel = uart_ch.SelectedIndex Then 'clear existing decoding on the same channel
+                    active_decoders(n).id = ""
+                End If
+            Next
             active_n_decoder = dec_to_edit
         End If
         ' Frees every uart_decoders entry that no active "uart" entry refers to. Entries on the
