@@ -116,7 +116,8 @@ Partial Public Class form_dec
 
     Private Sub form_dec_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling the close keeps this form instance alive, so it is only hidden and can be
-        ' shown again with its controls intact.
+        ' shown again with its controls intact. Closes not started by the user are let through.
+        If e.CloseReason <> System.Windows.Forms.CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         ' The field is reset before select_step runs because select_step reads the field, not its
         ' argument. This way the next time the dialog opens, it starts at the first step.
