@@ -4,7 +4,7 @@ Public Class form_dec_main
 
     'Dragging and Moving the Form with the Mouse
     Const WM_NCLBUTTONDOWN As Long = &HA1 'when Left mouse button is down on title
-    Const WM_NCLBUTTONUP As Long = &HA0
+    Const WM_NCLBUTTONUP As Long = &HA2
     Dim title_md As Boolean
     Dim mouse_d_loc As Point
     Dim form_old_loc As Point
@@ -170,7 +170,8 @@ Public Class form_dec_main
         End If
         Select Case e.ColumnIndex
             Case 0 'decimal
-                byte_val = CInt(Val(DataGridView1.Item(e.ColumnIndex, e.RowIndex).Value))
+                byte_val = Math.Max(0, Math.Min(255, CInt(Val(DataGridView1.Item(e.ColumnIndex, e.RowIndex).Value))))
+                DataGridView1.Item(e.ColumnIndex, e.RowIndex).Value = byte_val.ToString
                 DataGridView1.Item(e.ColumnIndex + 1, e.RowIndex).Value = "0x" & byte_val.ToString("X")
                 DataGridView1.Item(e.ColumnIndex + 2, e.RowIndex).Value = Chr(byte_val)
             Case 1 'hex
