@@ -550,7 +550,7 @@ Partial Public Class Form_sl2_gen
         ' envelope of 1000. Value is set before Maximum because carrier/11 is below the current
         ' Maximum here, so lowering Maximum afterwards never leaves Value above it.
         If pwm_carrier_freq.Value / 10 < pwm_envelope_freq.Value Then
-            If pwm_carrier_freq.Value / 10 > pwm_envelope_freq.Minimum Then
+            If pwm_carrier_freq.Value / 11 > pwm_envelope_freq.Minimum Then
                 pwm_envelope_freq.Value = pwm_carrier_freq.Value / 11
                 pwm_envelope_freq.Maximum = pwm_carrier_freq.Value / 11
             Else
