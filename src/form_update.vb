@@ -40,7 +40,7 @@ Public Class form_update
         Label3.Text = "File Size: " & Math.Round(length / 1024, 2) & " KB"
         Label5.Text = "Downloading: " & "http://www.vendor-site.example/scanastudio/scanastudio_setup.exe"
 
-        Label4.Text = "Downloaded " & Math.Round(position / 1024, 2) & " KB" & " of " & Math.Round(length / 1024, 2) & "KB" & " (" & ProgressBar1.Value & "%)"
+        Label4.Text = "Downloaded " & Math.Round(position / 1024, 2) & " KB" & " of " & Math.Round(length / 1024, 2) & "KB" & " (" & percent & "%)"
         If speed = -1 Then
             Label2.Text = "Speed: calculating..."
         Else
@@ -55,6 +55,7 @@ Public Class form_update
         Dim save_path As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) + "\scanastudio_setup.exe"
         whereToSave = save_path
         Label6.Text = "Save to: " + whereToSave
+        stop_update = False
         Call BackgroundWorker1.RunWorkerAsync()
     End Sub
     Public Sub cancel_download()
@@ -89,10 +90,12 @@ Public Class form_update
         Invoke(MyChangeTextsSafe, len, 0, 0, 0) 'Cross threading
 
         Dim fs As New FileStream(whereToSave, FileMode.Create)
+        Try
 
         Dim stopwatch As Stopwatch = New Stopwatch() ' start measuring time for speed
         Dim speed As Double = -1
         Dim speedI As Integer = 0
+        Dim speedBytes As Long = 0
         Dim readedb As Int32 = Nothing
         Dim percent As Int16
         While 1
@@ -104,20 +107,24 @@ Public Class form_update
             Dim fileBuffer() As Byte = New Byte(4095) {}
             Dim bytesRead As Int32 = resp.GetResponseStream().Read(fileBuffer, 0, 4096)
             readedb = readedb + bytesRead
-            percent = (((CLng(readedb) * 100) / len))
+            If len > 0 Then percent = (((CLng(readedb) * 100) / len))
             Invoke(MyChangeTextsSafe, len, readedb, percent, speed)   'Cross threading
             If bytesRead = 0 Then Exit While
             fs.Write(fileBuffer, 0, bytesRead)
             stopwatch.Stop()
             speedI = speedI + 1
-            If speedI >= 5 Then ' update speed every X chunks
-                speed = (4096 * 5) / (stopwatch.ElapsedMilliseconds / 1000)
+            speedBytes = speedBytes + bytesRead
+            If speedI >= 5 And stopwatch.ElapsedMilliseconds > 0 Then ' update speed every X chunks
+                speed = speedBytes / (stopwatch.ElapsedMilliseconds / 1000)
                 stopwatch.Reset()
                 speedI = 0
+                speedBytes = 0
             End If
         End While
+        Finally
         resp.GetResponseStream().Close()
         fs.Close()
+        End Try
         If BackgroundWorker1.CancellationPending Then
             Call File.Delete(whereToSave)
             Dim MyDownloadCompleteSafe As New DownloadCompleteSafe(AddressOf DownloadComplete)
@@ -167,7 +174,9 @@ Public Class form_update
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-
+        If e.Error IsNot Nothing Then
+            MessageBox.Show("An error occurred while downloading file: " & e.Error.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
     End Sub
 
     Private Sub Label4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label4.Click
@@ -193,6 +202,7 @@ Public Class form_update
     Private Sub bg_check_for_update_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bg_check_for_update.DoWork
         Const source As String = "http://www.vendor-site.example/scanastudio/version.txt"
         Dim save = Application.StartupPath ' Save the file in the application folder
+        v_online.build = 0
         Try
             My.Computer.Network.DownloadFile(source, save & "\o_version.txt", "", "", False, 10000, True)
 
@@ -204,6 +214,7 @@ Public Class form_update
             r.Close()
 
         Catch ex As Exception
+            e.Result = ex.Message
         End Try
     End Sub
 
@@ -213,6 +224,7 @@ Public Class form_update
             Button1.Enabled = True
         ElseIf (v_online.build = 0) Then
             Label1.Text = "Connection error! make sure you have an Internet connection."
+            If e.Result IsNot Nothing Then Label1.Text = "Update check failed: " & e.Result.ToString()
             Button1.Enabled = False
         Else
             Label1.Text = "No new version available," + ControlChars.NewLine + "you are already using the latest release"
