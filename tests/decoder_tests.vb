@@ -207,6 +207,13 @@ Public Class decoder_tests
                    wizard().baud_rate_incorrect_warning.Checked = False
                    Assert.True(decode("uart"))
                    Assert.Equal({"500-600 START||", "633-1433 0x48||[H]", "1600-1700 START||", "1733-2533 0x69||[i]"}, entries(0).ToArray())
+                   ' a wrong baud rate with the warning on: Yes decodes at the detected one
+                   wizard().text_baud.Text = "4800" : wizard().baud_rate_incorrect_warning.Checked = True
+                   ui.answer = DialogResult.Yes
+                   Assert.True(decode("uart"))
+                   ui.answer = DialogResult.OK
+                   Assert.Equal("9600", wizard().text_baud.Text)
+                   Assert.Equal({"0x48", "0x69"}, entries(0).Where(Function(e) e.Contains("0x")).Select(Function(e) e.Split(" "c)(1).Split("|"c)(0)).ToArray())
                End Sub)
     End Sub
 
@@ -424,6 +431,13 @@ Public Class decoder_tests
                    Assert.Equal({"60", "0x3C", "<"}, {CStr(grid.Item(0, 0).Value), CStr(grid.Item(1, 0).Value), CStr(grid.Item(2, 0).Value)})
                    Assert.Equal(2, ui.main().n_highligh_bytes)
                    Assert.Equal({60, 65}, ui.main().highlight_bytes.Take(2).ToArray())
+                   ' a decimal above a byte is held to 255
+                   grid.CurrentCell = grid.Item(0, grid.NewRowIndex)
+                   grid.BeginEdit(True)
+                   grid.EditingControl.Text = "300"
+                   grid.EndEdit()
+                   ui.pump(100)
+                   Assert.Equal({"255", "0xFF"}, {CStr(grid.Item(0, 2).Value), CStr(grid.Item(1, 2).Value)})
                    panel.Button15.PerformClick()
                End Sub)
     End Sub
@@ -446,6 +460,24 @@ Public Class decoder_tests
                    wizard().but_next.PerformClick()
                    Assert.Equal(0, wizard().add_dec_selected_step)
                    wizard().Close()
+                   ' editing a decoder: Previous and No to its removal stay on the settings, whose
+                   ' Finish decodes
+                   clear()
+                   Dim levels = idle({1, 1, 1, 1})
+                   uart(levels, 0, 500, "Hi")
+                   load(levels)
+                   wizard().uart_ch.SelectedIndex = 0 : wizard().text_baud.Text = "10000" : wizard().baud_rate_incorrect_warning.Checked = False
+                   Assert.True(decode("uart"))
+                   ui.main().reorganise_active_enc_list()
+                   ScanaStudio.My.MyProject.Forms.form_dec_main.current_dec_checklist.SelectedIndex = 0
+                   ScanaStudio.My.MyProject.Forms.form_dec_main.EditDecoderToolStripMenuItem.PerformClick()
+                   ui.answer = DialogResult.No
+                   wizard().but_prev.PerformClick()
+                   ui.answer = DialogResult.OK
+                   Assert.Equal(1, wizard().add_dec_selected_step)
+                   wizard().but_next.PerformClick()
+                   Assert.False(wizard().Visible)
+                   Assert.Equal("uart", active_decoders(0).id)
                End Sub)
     End Sub
 End Class

@@ -231,6 +231,10 @@ Public Class waveform_view_tests
                    Assert.True(view.txt_renanme_legend.Visible)
                    view.txt_renanme_legend.Text = "Data"
                    Assert.Equal("Data", form.setting_legend(1))
+                   ' a name wider than the legend is cut to fit
+                   view.txt_renanme_legend.Text = New String("W"c, 90)
+                   redraw_frontbuffer = True
+                   form.timer_handle()
                    view.txt_renanme_legend.Hide()
                    form.setting_legend(1) = "CH2"
                    form.dt_count = 0
