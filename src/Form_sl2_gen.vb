@@ -28,7 +28,7 @@ Partial Public Class Form_sl2_gen
     ''' such as the title bar. WM_NCLBUTTONUP is the matching release.
     ''' </summary>
     Const WM_NCLBUTTONDOWN As Long = &HA1&
-    Const WM_NCLBUTTONUP As Long = &HA0&
+    Const WM_NCLBUTTONUP As Long = &HA2&
 
     ''' <summary>
     ''' Like gen_list_SelectedIndex, this field has no type and is an Object.

@@ -1,6 +1,6 @@
 Public Class form_scanalogic2
     Const WM_NCLBUTTONDOWN As Long = &HA1 'messages for moving the window
-    Const WM_NCLBUTTONUP As Long = &HA0
+    Const WM_NCLBUTTONUP As Long = &HA2
     Dim title_md As Boolean 'is the title bar being moved (with moise)
     ''' <summary>
     ''' Title-bar drags arrive as non-client mouse messages. Button-down marks a drag so the Move
