@@ -52,6 +52,7 @@ Public Class form_config
     ''' </summary>
     Private Sub form_config_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
+        If e.CloseReason <> System.Windows.Forms.CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
 

@@ -230,6 +230,7 @@ Public Class form_dec_main
     ''' The toolbar button is unchecked to match.
     ''' </summary>
     Private Sub form_dec_main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> System.Windows.Forms.CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Form1.tsbutton_show_decoder_main.Checked = False
         Me.Hide()

@@ -225,6 +225,7 @@ Public Class form_scanalogic2
 
         ' Closing is cancelled and the form hidden, so this instance keeps its settings; the main
         ' toolbar toggle is unchecked to match.
+        If e.CloseReason <> System.Windows.Forms.CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Form1.ts_config.Checked = False
         Me.Hide()

@@ -48,6 +48,7 @@ Partial Public Class Form_sl2_gen
 
     Private Sub Form_sl2_gen_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'Cancel the Close and just Hide the form so that this form can still respond to events and easily show the form again
+        If e.CloseReason <> System.Windows.Forms.CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         ' Unchecks the main window's menu toggle so it matches the hidden panel.
         Form1.ts_show_gen.Checked = False

@@ -26,6 +26,7 @@ Public Class form_sl2_gen_new_signal
     Private Sub form_sl2_gen_new_signal_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The close is cancelled and the form hidden, so the same instance and its choices are
         ' kept for the next pop().
+        If e.CloseReason <> System.Windows.Forms.CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -4,6 +4,7 @@ Public Class form_sl2_gen_timing_options
     Private Sub form_sl2_gen_timing_options_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling the close and hiding instead keeps this one instance alive, so pop() can show
         ' it again with its selections intact.
+        If e.CloseReason <> System.Windows.Forms.CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -16,6 +16,7 @@ Public Class form_start_fft
     Private Sub form_start_fft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling keeps this instance alive so pop can show it again; the toolbar toggle is
         ' cleared to match.
+        If e.CloseReason <> System.Windows.Forms.CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         form1.ts_fft.Checked = False
         Me.Hide()
