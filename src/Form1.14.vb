@@ -248,6 +248,7 @@ Partial Public Class Form1
         usb_data = avr_hid.hid_read()
         Thread.Sleep(LEGEND_OFFSET_PX)
         usb_data = avr_hid.hid_read()
+        If usb_data Is Nothing Then ReDim usb_data(avr_hid.hid_report_lenght - 1)
         If usb_data(1) = KEEP_LAST_MODE Then
             set_devices_status_label(1, "")
         Else
