@@ -732,9 +732,8 @@ Partial Public Class Form1
 
 
         If (Len(SaveFileDialog1.FileName) > 50) Then
-            ' The start index Len - 45 with length 46 keeps the last 46 characters. This depends
-            ' on TIME_TABLE_Y_OFFSET staying 45.
-            loaded_file_name = "..." & Mid(SaveFileDialog1.FileName, Len(SaveFileDialog1.FileName) - TIME_TABLE_Y_OFFSET, 46)
+            ' The start index Len - 45 with length 46 keeps the last 46 characters.
+            loaded_file_name = "..." & Mid(SaveFileDialog1.FileName, Len(SaveFileDialog1.FileName) - 45, 46)
             loaded_file_path = SaveFileDialog1.FileName
         Else
             loaded_file_name = SaveFileDialog1.FileName

@@ -241,15 +241,15 @@ Partial Public Class Form1
         boolean_result = avr_hid.hid_write(usb_data)
 
         ' Blocks the calling thread 100 ms, twice in total, to give the device time to answer.
-        Thread.Sleep(LEGEND_OFFSET_PX)
+        Thread.Sleep(100)
         gen_mode = False
 
         ' The first reply is discarded; only the second read is checked.
         usb_data = avr_hid.hid_read()
-        Thread.Sleep(LEGEND_OFFSET_PX)
+        Thread.Sleep(100)
         usb_data = avr_hid.hid_read()
         If usb_data Is Nothing Then ReDim usb_data(avr_hid.hid_report_lenght - 1)
-        If usb_data(1) = KEEP_LAST_MODE Then
+        If usb_data(1) = 99 Then
             set_devices_status_label(1, "")
         Else
             MsgBox("Error: Device not responding correctly.", MsgBoxStyle.OkOnly, "SCANALOGIC 2")

@@ -49,8 +49,8 @@ Partial Public Class Form1
     Public cb_fft_ch(8) As CheckBox
 #End Region
     Public custom_colors(15) As Integer     'Custom colors
-    Public uart_bytes(4, 5, 20000), i2c_bytes(4, anim_max_steps - 1, 20000), spi_bytes(4, anim_max_steps - 1, 20000) As Integer
-    Public ow_bytes(4, anim_max_steps - 1, 20000), lin_bytes(4, anim_max_steps - 1, 20000), manchester_bytes(4, anim_max_steps - 1, 20000) As Integer
+    Public uart_bytes(4, 5, 20000), i2c_bytes(4, 9, 20000), spi_bytes(4, 9, 20000) As Integer
+    Public ow_bytes(4, 9, 20000), lin_bytes(4, 9, 20000), manchester_bytes(4, 9, 20000) As Integer
     Public maple_bytes(4, 11, 20000) As Integer
     ' the following arrays store filtered analog signals
     Public plot_compare(4, 800000) As Integer 'compare array (could be made shared with clipboard since not used at the same time)
@@ -409,7 +409,7 @@ Partial Public Class Form1
     Private Sub timer_benchmark_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timer_benchmark.Tick
         ' The count is collected over one timer_benchmark period and then reset, so the reading
         ' depends on that timer's interval.
-        fps = benchmark * anim_max_steps       ' measured fps
+        fps = benchmark * 10       ' measured fps
         benchmark = 0
     End Sub
 
@@ -421,8 +421,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub time_stamp_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles time_stamp.Tick
-        ' This counts ticks but stops once it reaches LEGEND_OFFSET_PX.
-        If view_port_stable_timer < LEGEND_OFFSET_PX Then view_port_stable_timer += 1
+        ' This counts ticks but stops once it reaches 100.
+        If view_port_stable_timer < 100 Then view_port_stable_timer += 1
 
         If sl2_activate_autorefresh.Checked Then 'Autorefresh activated
 

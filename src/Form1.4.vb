@@ -129,8 +129,8 @@ Partial Public Class Form1
         'creates sampling depth list
         form_scanalogic2.sampling_depth.Items.Clear()
         ' Fills the depth list with x*124*8 for x = 10, 20 ... 260, e.g. 9920 to 257920, then adds
-        ' 261888 below. The step is anim_max_steps, so changing that constant changes this list.
-        For x As Integer = anim_max_steps To 260 Step anim_max_steps
+        ' 261888 below.
+        For x As Integer = 10 To 260 Step 10
             form_scanalogic2.sampling_depth.Items.Add(CStr((x * 124 * 8)))
         Next
         form_scanalogic2.sampling_depth.Items.Add(CStr((264 * 124 * 8)))

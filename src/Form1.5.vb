@@ -40,7 +40,7 @@ Partial Public Class Form1
         If (Dir(OpenFileDialog1.FileName) <> "") Then 'file exists
 
             If (Len(OpenFileDialog1.FileName) > 50) Then
-                loaded_file_name = "..." & Mid(OpenFileDialog1.FileName, Len(OpenFileDialog1.FileName) - TIME_TABLE_Y_OFFSET, 46)
+                loaded_file_name = "..." & Mid(OpenFileDialog1.FileName, Len(OpenFileDialog1.FileName) - 45, 46)
             Else
                 loaded_file_name = OpenFileDialog1.FileName
             End If

@@ -253,11 +253,11 @@ Partial Public Class Form1
                                 ByVal ArcSize As Integer,
                                 ByVal is_highligh As Boolean)
         Dim RectangleX = Rect
-        ' The gradient starts MIN_GRID_WIDTH_PX (35) pixels above the shape, so the shape's top
+        ' The gradient starts 35 pixels above the shape, so the shape's top
         ' already shows part of the way to Color2. For a 35-pixel-high shape, the top is halfway
         ' between the colours.
-        RectangleX.Y -= (MIN_GRID_WIDTH_PX)
-        RectangleX.Height += (MIN_GRID_WIDTH_PX)
+        RectangleX.Y -= (35)
+        RectangleX.Height += (35)
 
         If Rect.Width < ArcSize * 2 / 3 Then
             If Rect.Width > 2 Then

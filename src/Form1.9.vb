@@ -210,8 +210,8 @@ Partial Public Class Form1
         ' 24 / height is 12 pixels in GL units. For a 480 px PictureBox it is 0.05.
         circle_height_gl = 24 / form_main.PictureBox1.Height
         text_shift_gl = glc_pixel_to_gloffset(7, True)
-        ' The tag body is RIGHT_OFFSET_PX (30 px) wide.
-        text_width_gl = glc_pixel_to_gloffset(RIGHT_OFFSET_PX, True)
+        ' The tag body is 30 px wide.
+        text_width_gl = glc_pixel_to_gloffset(30, True)
 
         font = Tao.FreeGlut.Glut.GLUT_BITMAP_HELVETICA_12
 

@@ -421,7 +421,7 @@ Partial Public Class Form1
             '/////////////////////////////////////////////////////////////////////////////////////////////////////////////////////////
             For l1 = 1 To l
                 ' //The number of element in each group
-                form_wait.busy_start(Me, "Performing FFT analysis on CH" & (ch + 1).ToString, l1 * KEEP_LAST_MODE / l)
+                form_wait.busy_start(Me, "Performing FFT analysis on CH" & (ch + 1).ToString, l1 * 99 / l)
                 tsprogress.Value = tsprogress.Value + 1
                 ' Stage l1 combines blocks of l2 = 2^l1 points, with butterfly partners i1 = l2 /
                 ' 2 apart. For n = 8 the stages use l2 = 2, 4 and 8.

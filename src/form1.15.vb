@@ -321,7 +321,7 @@ Check_device_state_again:
 
                     load_playback_state_machine = 99
 
-                Case KEEP_LAST_MODE
+                Case 99
 
 
                     ' Direction 2 uploads channels 0 and 1, and direction 3 uploads channels 2 and

@@ -180,8 +180,8 @@ trigger_pos_found:
         abort = False
         current_device_busy = True
 
-        ' This is a state machine: 0 starts the device, KEEP_LAST_MODE picks the first channel, 1
-        ' sends data and 4 finishes. KEEP_LAST_MODE must differ from 0, 1 and 4.
+        ' This is a state machine: 0 starts the device, 99 picks the first channel, 1 sends data
+        ' and 4 finishes.
         While (1)
 
             Select Case load_playback_state_machine
@@ -198,9 +198,9 @@ trigger_pos_found:
                         delay = delay + 1
                     End While
                     watch.Stop()
-                    load_playback_state_machine = KEEP_LAST_MODE
+                    load_playback_state_machine = 99
 
-                Case KEEP_LAST_MODE
+                Case 99
                     ' Modes 1 and 2 start at channel 0 and mode 3 starts at channel 2. Any other
                     ' mode returns without sending, and playback_data_sent is not set.
                     If current_scanalogic_mode = 2 Then
@@ -244,8 +244,8 @@ trigger_pos_found:
                         sent_bytes = sent_bytes + 124
                         load_playback_programme_counter = load_playback_programme_counter + 124
                         ' The bar reaches full scale at 300000 bytes counted across all channels.
-                        ' The ProgressChanged handler sets Maximum to LEGEND_OFFSET_PX to match.
-                        bg_load_play_back_data.ReportProgress((LEGEND_OFFSET_PX * load_playback_programme_counter) / load_playback_expected_sent_bytes, "Sending playback data to device")
+                        ' The ProgressChanged handler sets Maximum to 100 to match.
+                        bg_load_play_back_data.ReportProgress((100 * load_playback_programme_counter) / load_playback_expected_sent_bytes, "Sending playback data to device")
 
                     End While
                     usb_data(0) = 11
@@ -271,7 +271,7 @@ trigger_pos_found:
 
                         sent_bytes = sent_bytes + 124
                         load_playback_programme_counter = load_playback_programme_counter + 124
-                        bg_load_play_back_data.ReportProgress((LEGEND_OFFSET_PX * load_playback_programme_counter) / load_playback_expected_sent_bytes, "Sending playback data to device")
+                        bg_load_play_back_data.ReportProgress((100 * load_playback_programme_counter) / load_playback_expected_sent_bytes, "Sending playback data to device")
 
                     End While
                     usb_data(0) = 11
@@ -305,7 +305,7 @@ trigger_pos_found:
     End Sub
 
     Private Sub bg_load_play_back_data_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bg_load_play_back_data.ProgressChanged
-        tsprogress.Maximum = LEGEND_OFFSET_PX
+        tsprogress.Maximum = 100
         tsprogress.Value = e.ProgressPercentage
 
         'if text has changed, log it
