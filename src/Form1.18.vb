@@ -164,7 +164,7 @@ Partial Public Class Form1
             ' The view is 2 GL units wide. Taking off the legend and right margins and dividing by
             ' the capture length in GL units gives the scale that fits every sample on screen.
             ' With margins of 0.1 and 0.05 and a length of 10, this gives (2-0.15)/10 = 0.185.
-            min_gl_scale = (2 - glc_pixel_to_gloffset_scaled(LEGEND_OFFSET_PX) - glc_pixel_to_gloffset_scaled(RIGHT_OFFSET_PX)) / max_wf_gl_offset
+            min_gl_scale = (2 - glc_pixel_to_gloffset_unscaled(LEGEND_OFFSET_PX) - glc_pixel_to_gloffset_unscaled(RIGHT_OFFSET_PX)) / max_wf_gl_offset
             ' zoom1 is the current scale and zoom2 the target scale. Setting zoom_in_progress
             ' hands the change over as a zoom between the two, not as a direct glScalef.
             zoom1 = glg_scale(True)
