@@ -308,8 +308,6 @@ Partial Public Class Form1
             RightDown.X += gl_x_offset
             RightDown.Y *= gl_y_unit
             RightDown.Y += gl_y_offset
-            LefUp.Y = LefUp.Y
-            RightDown.Y = RightDown.Y
 
             Gl.glVertex2f(LefUp.X, LefUp.Y)
             Gl.glVertex2f(RightDown.X, RightDown.Y)

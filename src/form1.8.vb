@@ -473,8 +473,6 @@ hotspots_done:
             cur_left.Y = cur_left.Y * FlipV + cur_trans_y
             cur_right.X = cur_right.X * FlipH + cur_trans_x
             cur_right.Y = cur_right.Y * FlipV + cur_trans_y
-            cur_left.Y = cur_left.Y
-            cur_right.Y = cur_right.Y
             Gl.glVertex2f(cur_left.X, cur_left.Y)
             Gl.glVertex2f(cur_right.X, cur_right.Y)
             ' Closes either the glBegin at the top of the channel or the one reopened after the
