@@ -705,18 +705,13 @@ get_out:
             Exit Sub
         End If
 
-        If load_from_gz Then
-            System.IO.File.Delete(OpenFileDialog1.FileName)
-        End If
+        restore_gz_name(load_from_gz, file_bck)
 
         sw.Stop()
         sw.Reset()
         sw.Start()
 
         last_active_delta_t = &H3E7
-        If Not (file_bck = "") Then
-            OpenFileDialog1.FileName = file_bck
-        End If
 
 
         For tempi = 0 To 4
