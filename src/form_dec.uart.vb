@@ -94,12 +94,12 @@ Partial Public Class form_dec
         Next
 
         Dim active_n_decoder As Integer
+        For n As Integer = 0 To 7
+            If n <> dec_to_edit And (active_decoders(n).id = "uart") And uart_decoders(active_decoders(n).n).channel = uart_ch.SelectedIndex Then 'clear existing decoding on the same channel
+                active_decoders(n).id = ""
+            End If
+        Next
         If dec_to_edit < 0 Then ' if  not editing an existing decoder
-            For n As Integer = 0 To 7
-                If (active_decoders(n).id = "uart") And uart_decoders(active_decoders(n).n).channel = uart_ch.SelectedIndex Then 'clear existing decoding on the same channel
-                    active_decoders(n).id = ""
-                End If
-            Next
             For n As Integer = 0 To 7
                 If (active_decoders(n).id = "") Then
                     active_n_decoder = n
@@ -108,11 +108,6 @@ Partial Public Class form_dec
                 End If
             Next
         Else
-            For n As Integer = 0 To 7
-                If n <> dec_to_edit And (active_decoders(n).id = "uart") And uart_decoders(active_decoders(n).n).channel = uart_ch.SelectedIndex Then 'clear existing decoding on the same channel
-                    active_decoders(n).id = ""
-                End If
-            Next
             active_n_decoder = dec_to_edit
         End If
         ' Frees every uart_decoders entry that no active "uart" entry refers to. Entries on the
