@@ -6,12 +6,6 @@ Module dynamic_zoom
     Public Function next_zoom_level(ByVal fractional_selected_sample As Single, ByVal z0 As Single, ByVal z1 As Single) As Boolean
         Dim finished As Boolean = False
         current_zoom_step += 1
-        ' Call STEPS + 1 applies no zoom and only resets the shared counter.
-        If current_zoom_step > STEPS Then
-            current_zoom_step = 0
-            finished = True
-            Return finished
-        End If
         Dim zoom_factor As Single = get_factor(current_zoom_step, z0, z1)
         Form1.gl_zoom(zoom_factor, fractional_selected_sample)
         'Check for end
