@@ -421,7 +421,7 @@ Module file_system
             Dim i As Integer
             clear_all_gen_signals()
             form_main.main_user_comments.Text = "~ User comments ~" & vbCrLf & "~~~~~~~~~~~~~~~~~" & vbCrLf & "User can type here any comments relative to the waveform." & vbCrLf & "Those comments are preserved and saved in the .SST (ScanaStudio Workspace) file along with the waveform, decoders, and all other configurations."
-            While line <> "[EOF]"
+            While line IsNot Nothing AndAlso line <> "[EOF]" ' a file cut short ends at its last line
                 If Mid(line, 1, 1) <> "[" Then
                     parse_line(line)
                 ElseIf InStr(line, "gl_matrix]") > 1 Then
@@ -655,7 +655,7 @@ MSS:
             line = sr.ReadLine
             Dim bIsSampRate As Boolean
             bIsSampRate = False
-            While line <> "[EOF]"
+            While line IsNot Nothing AndAlso line <> "[EOF]" ' a file cut short ends at its last line
                 If Mid(line, 1, 1) <> "[" Then
                     If InStr(line, build_var_str("n_samples_v2")) > 0 Then
                         line = Replace(line, "n_samples_v2", "n_samples_cmp")
