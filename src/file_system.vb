@@ -657,7 +657,7 @@ MSS:
             bIsSampRate = False
             While line IsNot Nothing AndAlso line <> "[EOF]" ' a file cut short ends at its last line
                 If Mid(line, 1, 1) <> "[" Then
-                    If InStr(line, build_var_str("n_samples_v2")) > 0 Then
+                    If InStr(line, " n_samples_v2 ") > 0 Then ' the depth line, whatever depth the file holds
                         line = Replace(line, "n_samples_v2", "n_samples_cmp")
                         parse_line(line)
                     ElseIf InStr(line, build_var_str("sl2_sampling_rate_cbo")) > 0 Then
