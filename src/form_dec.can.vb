@@ -43,6 +43,7 @@ Partial Public Class form_dec
                         If ch = channel Then
                             If MsgBox("Channel " & (channel + 1).ToString & " is currently used by another decoder (" & dec_name(active_decoders(g).id) & ")" & vbCrLf & "do you wish to clear existing decoding data and continue?", MsgBoxStyle.YesNo, "SCANALOGIC-2") = MsgBoxResult.No Then Exit Function
                             remove_decoder_active_list(g)
+                            g -= 1 ' the next decoder moved into this slot
                             Exit For
                         End If
                     End If

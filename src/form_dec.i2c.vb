@@ -62,6 +62,7 @@ Partial Public Class form_dec
                                     Return False
                                 Else
                                     remove_decoder_active_list(i)
+                                    i -= 1 ' the next decoder moved into this slot
                                     ' That decoder is already removed, so its remaining channels
                                     ' need not be checked.
                                     GoTo continue_next_decoder

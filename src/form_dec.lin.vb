@@ -45,6 +45,7 @@ Partial Public Class form_dec
                         If (adch = channel) Then
                             If (MsgBox("Channel " & (channel + 1).ToString & " is currently used by another decoder (" & dec_name(active_decoders(adec).id) & ")" & vbCrLf & "do you wish to clear existing decoding data and continue?", MsgBoxStyle.YesNo, "SCANALOGIC-2") = MsgBoxResult.No) Then Return False
                             remove_decoder_active_list(adec)
+                            adec -= 1 ' the next decoder moved into this slot
                             Exit For
                         End If
                     End If

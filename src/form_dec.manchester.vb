@@ -47,6 +47,7 @@ Partial Public Class form_dec
                                 Return False ' user has chicken'ed out
                             End If
                             remove_decoder_active_list(n)
+                            n -= 1 ' the next decoder moved into this slot
                             ' This leaves only the channel loop. The other decoders are still
                             ' checked.
                             Exit For

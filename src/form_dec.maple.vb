@@ -44,6 +44,7 @@ Partial Public Class form_dec
                                     Exit Function
                                 Else
                                     remove_decoder_active_list(k)
+                                    k -= 1 ' the next decoder moved into this slot
                                     ' Jumping to the next k after removing avoids prompting again
                                     ' for the same decoder's second channel.
                                     GoTo skip

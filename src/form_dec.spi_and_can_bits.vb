@@ -128,6 +128,7 @@ Partial Public Class form_dec
                                 ' Channel numbers are shown 1-based; selected_chans is 0-based.
                                 If (MsgBox("Channel " + (selected_chans(i4) + 1).ToString + " is currently used by another decoder (" + dec_name(active_decoders(i2).id) + ")" + vbCrLf + "do you wish to clear existing decoding data and continue?", vbYesNo, "SCANALOGIC-2") = vbNo) Then Return False
                                 remove_decoder_active_list(i2)
+                                i2 -= 1 ' the next decoder moved into this slot
                                 ' Once one shared channel is found, the whole decoder has been
                                 ' removed, so the remaining channels are skipped and the user is
                                 ' asked only once per decoder.

@@ -255,6 +255,7 @@ Partial Public Class form_dec
         For i = active_dec To 6
             active_decoders(i) = active_decoders(i + 1)
         Next i
+        If dec_to_edit > active_dec Then dec_to_edit -= 1 ' the decoder being edited moves down too
         ' The copies share their arrays, so the emptied last slot gets arrays of its own.
         active_decoders(7).id = ""
         active_decoders(7).channels_used = New Boolean(8) {}
@@ -299,6 +300,7 @@ Partial Public Class form_dec
                                 Return False
                             Else
                                 remove_decoder_active_list(active_dec)
+                                active_dec -= 1 ' the next decoder moved into this slot
                                 Exit For
                             End If
                         End If

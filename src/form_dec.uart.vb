@@ -83,6 +83,7 @@ Partial Public Class form_dec
                                 Return False
                             Else
                                 remove_decoder_active_list(i)
+                                i -= 1 ' the next decoder moved into this slot
                                 ' Leaves only the inner channel loop. The other decoders are still
                                 ' checked.
                                 Exit For

@@ -393,6 +393,27 @@ Public Class decoder_tests
                    Assert.Contains("0x59", entries(0)(1))
                    Assert.Equal("", active_decoders(1).id)
                    Assert.NotSame(active_decoders(6).std_bytes, active_decoders(7).std_bytes)
+                   ' a decoder edited onto the channel of an earlier slot stays one decoder
+                   wizard().onewire_ch.SelectedIndex = 1
+                   Assert.True(decode("onewire"))
+                   ScanaStudio.general_functions.dec_to_edit = 1
+                   wizard().onewire_ch.SelectedIndex = 3
+                   ui.answer = DialogResult.Yes
+                   Assert.True(wizard().decode_onewire(False, 0, True))
+                   Assert.Equal({"onewire", ""}, {active_decoders(0).id, active_decoders(1).id})
+                   ' two decoders on the channel a new one takes are both cleared
+                   clear()
+                   wizard().sda_combo.SelectedIndex = 0 : wizard().scl_combo.SelectedIndex = 1
+                   Assert.True(decode("i2c"))
+                   wizard().sda_combo.SelectedIndex = 2 : wizard().scl_combo.SelectedIndex = 3
+                   Assert.True(decode("i2c"))
+                   ScanaStudio.general_functions.dec_to_edit = 1
+                   wizard().scl_combo.SelectedIndex = 1
+                   Assert.True(wizard().decode_i2c(False, 0, True))
+                   wizard().onewire_ch.SelectedIndex = 1
+                   Assert.True(decode("onewire"))
+                   ui.answer = DialogResult.OK
+                   Assert.Equal({"onewire", ""}, {active_decoders(0).id, active_decoders(1).id})
                End Sub)
     End Sub
 
