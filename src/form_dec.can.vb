@@ -405,6 +405,7 @@ begin_frame_process:
 
         ''=========================================
         'data field
+        If buffer_state(If(is_extended, 31, 11)) = 1 Then byte_bal = 0 ' a remote frame has no data field
         For g = 0 To byte_bal - 1
             ' Only the per-byte bit index resets. n_same, decode_sample_state and form_error
             ' carry over, because stuffing runs across byte and field boundaries. A stuff bit
@@ -650,10 +651,11 @@ end_crc:
             End If
             If (i >= n_high_samples_real + sample_period) Then
 
-                ' Stuffing ends with the CRC, so from here every sampled bit counts and n_same
-                ' is no longer updated. Bit 1 is the CRC delimiter, bit 2 the ACK slot, bit 3
-                ' the ACK delimiter, and bits 4..10 the seven EOF bits.
-                n_high_samples += 1
+                ' Stuffing ends with the CRC: a stuff bit after its last bit is skipped, then every
+                ' sampled bit counts and n_same is no longer updated. Bit 1 is the CRC delimiter,
+                ' bit 2 the ACK slot, bit 3 the ACK delimiter, and bits 4..10 the seven EOF bits.
+                If form_error = False Then n_high_samples += 1
+                form_error = False
 
                 n_high_samples_real = sample_start
                 ' Both delimiters must be recessive. A dominant level is a form error and

@@ -98,15 +98,16 @@ Public Class decoder_tests
         Next
     End Sub
 
-    ' A CAN data frame (standard id) at 100 samples a bit, with its CRC, stuffing and an ACK.
-    Private Shared Sub can(ByVal levels As Integer(,), ByVal ch As Integer, ByVal at As Integer, ByVal id As Integer, ByVal data As Integer())
+    ' A CAN data frame (standard id) at 100 samples a bit, with its CRC, stuffing and an ACK; a
+    ' remote frame when it asks for a length.
+    Private Shared Sub can(ByVal levels As Integer(,), ByVal ch As Integer, ByVal at As Integer, ByVal id As Integer, ByVal data As Integer(), Optional ByVal remote_length As Integer = -1)
         Dim bits As New List(Of Integer) From {0}
         For b As Integer = 10 To 0 Step -1
             bits.Add((id >> b) And 1)
         Next
-        bits.AddRange({0, 0, 0})
+        bits.AddRange({If(remote_length < 0, 0, 1), 0, 0})
         For b As Integer = 3 To 0 Step -1
-            bits.Add((data.Length >> b) And 1)
+            bits.Add((If(remote_length < 0, data.Length, remote_length) >> b) And 1)
         Next
         For Each value As Integer In data
             For b As Integer = 7 To 0 Step -1
@@ -297,6 +298,17 @@ Public Class decoder_tests
                    Dim report As String = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "dec_report.htm")
                    Assert.Contains("Data length code: 2 Bytes", report)
                    Assert.Contains("Data: 0x11", report)
+                   ' a stuff bit after the CRC's last bit, and a remote frame asking for 2 bytes
+                   levels = idle({1, 1, 1, 1})
+                   can(levels, 0, 500, &H100, {&HF})
+                   can(levels, 3, 500, &H123, {}, 2)
+                   load(levels)
+                   wizard().can_ch_combo.SelectedIndex = 0
+                   Assert.True(decode("can"))
+                   wizard().can_ch_combo.SelectedIndex = 3
+                   Assert.True(decode("can"))
+                   Assert.Equal({"3400-5000 CRC CHECK : 0x6CA0 OK||", "5200-5300 Acknowledge|A|", "5400-6100 End Of Frame|E|"}, entries(0).Skip(4).ToArray())
+                   Assert.Equal({"1700-2400 Data length code:  Bytes||", "2400-3900 CRC CHECK : 0x5536 OK||", "4000-4100 Acknowledge|A|"}, entries(1).Skip(2).Take(3).ToArray())
                End Sub)
     End Sub
 
