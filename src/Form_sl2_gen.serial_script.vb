@@ -198,10 +198,10 @@ Partial Public Class Form_sl2_gen
 									pos = pos + ("PARITY=").Length
 									numstr = Trim(Microsoft.VisualBasic.Mid(str_line, pos, str_line.Length - pos))
 									
-									' N, E and O are searched for anywhere in the value, in that
-									' order. A value holding an N selects no parity even if it
-									' also holds E or O, as EVEN does.
-									If Not InStr(1, numstr, "N") = 0 Then
+									' N is taken only as the first letter, so NONE selects no
+									' parity and EVEN even; E and O are then searched for anywhere
+									' in the value, in that order.
+									If InStr(1, numstr, "N") = 1 Then
 										uart_parity = "N"
 									ElseIf Not InStr(1, numstr, "E") = 0 Then
 										uart_parity = "E"
