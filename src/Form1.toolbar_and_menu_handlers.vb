@@ -457,9 +457,8 @@ Partial Public Class Form1
         ElseIf freq < 1000 Then
             freq_txt = freq.ToString("0.0000") & " KHz"
         Else
-            ' MHz is rounded to a whole number before formatting: 2500 gives Floor(2.5 + 0.5) = 3,
-            ' shown as "3.0000 Mhz".
-            freq = Math.Floor(freq / 1000 + 0.5)
+            ' Above 1000 kHz it is shown in MHz: 2500 gives "2.5000 Mhz".
+            freq = freq / 1000
             freq_txt = freq.ToString("0.0000") & " Mhz"
         End If
 

@@ -199,6 +199,11 @@ Public Class waveform_view_tests
                    ' the measure's information on the clipboard: 200 samples of a 200-sample period
                    form.CopyTimeMeasureInfoToolStripMenuItem.PerformClick()
                    Assert.StartsWith("M0-M1: T=200.000 us   F=5.0000 KHz   Duty Cycle=5", Clipboard.GetText())
+                   ' the same 200 samples 500 times faster: 2.5 MHz
+                   form.sample_period_ms /= 500
+                   form.CopyTimeMeasureInfoToolStripMenuItem.PerformClick()
+                   form.sample_period_ms *= 500
+                   Assert.Contains("F=2.5000 Mhz", Clipboard.GetText())
                    ' copy the block, paste it on CH3 at sample 1000
                    form.CopyBockToClipboardToolStripMenuItem.PerformClick()
                    form.PasteBlockFromClipboardToolStripMenuItem.PerformClick()
