@@ -26,6 +26,7 @@ Partial Public Class Form1
             End If
 
             If form_scanalogic2.data_direction_combo.SelectedIndex = 1 Then  'Generator ON
+                form_wait.busy_end() ' nothing to analyse
                 set_devices_status_label(-2, "Generator ON.")
                 log("Generator ON.", True)
             Else

@@ -133,6 +133,14 @@ Public Class device_tests
                    ui.pump(5000, Function() Not form.BackgroundWorker1.IsBusy)
                    Assert.False(form.BackgroundWorker1.IsBusy)
                    Assert.True(form.abort)
+                   ' the generator chosen while a capture runs: the capture's end closes the wait window
+                   device().trigger_type.SelectedIndex = 3
+                   form.sl2_start()
+                   device().data_direction_combo.SelectedIndex = 1
+                   ui.pump(5000, Function() Not form.BackgroundWorker1.IsBusy)
+                   ui.pump(200)
+                   device().data_direction_combo.SelectedIndex = 0
+                   Assert.False(ScanaStudio.My.MyProject.Forms.form_wait.Visible)
                End Sub)
     End Sub
 
