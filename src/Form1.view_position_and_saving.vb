@@ -437,8 +437,6 @@ Partial Public Class Form1
         Dim i, j As Integer
         Dim ss As String
 
-        file_system.save_workspace("c:\test.sst")
-
         ' The file is written first as plain text, one value per line. A reader must consume the
         ' lines in exactly this order.
         Using objwriter As New System.IO.StreamWriter(filename, False)
