@@ -45,13 +45,7 @@ Public Class compare_fft_tests
                    ui.open(ui.write_scl("live.scl", 0.001, square(200)))
                    form.ToolStripMenuItem1.PerformClick()
                    Assert.Equal({0, 1, 0}, {form.plot_compare(0, 25), form.plot_compare(0, 75), form.plot_compare(1, 25)})
-                   Using input As New IO.StreamReader(New IO.Compression.GZipStream(IO.File.OpenRead(other), IO.Compression.CompressionMode.Decompress))
-                       Dim text As String = input.ReadToEnd()
-                       input.Close()
-                       Using output As New IO.StreamWriter(New IO.Compression.GZipStream(IO.File.Create(other), IO.Compression.CompressionMode.Compress))
-                           output.Write(text.Substring(0, text.IndexOf("[EOF]")))
-                       End Using
-                   End Using
+                   ui.cut_before_eof(other, other)
                    form.disable_compare_wavefrom()
                    form.ToolStripMenuItem1.PerformClick()
                    Assert.Equal(1, form.plot_compare(0, 75))

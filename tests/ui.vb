@@ -147,6 +147,17 @@ Public Module ui
         Return file
     End Function
 
+    ' A saved workspace cut short before its [EOF] line, written to dest (which may be the same file).
+    Public Sub cut_before_eof(ByVal source As String, ByVal dest As String)
+        Dim text As String
+        Using input As New StreamReader(New Compression.GZipStream(File.OpenRead(source), Compression.CompressionMode.Decompress))
+            text = input.ReadToEnd()
+        End Using
+        Using output As New StreamWriter(New Compression.GZipStream(File.Create(dest), Compression.CompressionMode.Compress))
+            output.Write(text.Substring(0, text.IndexOf("[EOF]")))
+        End Using
+    End Sub
+
     ' The simulated device's input pins, in the program's "Export waveforms as CSV" format.
     Public Function write_csv(ByVal name As String, ByVal rows As Integer, ByVal levels As Func(Of Integer, Integer, Integer)) As String
         Dim file As String = temp_file(name)

@@ -53,10 +53,7 @@ Public Class workspace_tests
                    Assert.Equal("0x48", active_decoders(0).std_bytes(1).dec_text(0).txt_hex)
                    ' a copy cut short before its end line opens with what it holds
                    Dim cut As String = ui.temp_file("cut.sst")
-                   Using input As New IO.StreamReader(New IO.Compression.GZipStream(IO.File.OpenRead(file), IO.Compression.CompressionMode.Decompress)), output As New IO.StreamWriter(New IO.Compression.GZipStream(IO.File.Create(cut), IO.Compression.CompressionMode.Compress))
-                       Dim text As String = input.ReadToEnd()
-                       output.Write(text.Substring(0, text.IndexOf("[EOF]")))
-                   End Using
+                   ui.cut_before_eof(file, cut)
                    form.marker_count = 0
                    ui.open(cut)
                    Assert.Equal(2, form.marker_count)
